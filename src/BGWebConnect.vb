@@ -1,0 +1,17 @@
+Public Class BGWebConnect
+    ''' <summary>
+    ''' The URL is handed to the shell, which opens it with the default handler for its scheme;
+    ''' bNewBrowser does not change that.
+    ''' </summary>
+    Public Sub Connect(ByVal sURL As String, Optional ByVal bNewBrowser As Boolean = True)
+        ' ------------------------------------------------------------------------------------------------------------------------
+        ' Purpose:          This method opens a Web site.
+        ' Example people:   Open a web site.
+        ' Input parameters: sURL         String  A site's URL
+        ' Return value:     n/a.
+        ' Date:             02/20/2009 - (02/20/2009)
+        ' Date modified:    02/20/2009 - (02/20/2009)
+        ' ------------------------------------------------------------------------------------------------------------------------
+        Process.Start(sURL)
+    End Sub
+End Class
