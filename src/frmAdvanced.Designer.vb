@@ -656,7 +656,7 @@ Partial Class frmAdvanced
         CType(Me.numRate, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
         Me.PerformLayout()
-        ldr.ResourceLoader.load_resources(Me)
+        ldr.FormResourceLoader.load_resources(Me)
 
     End Sub
     Friend WithEvents btnOk As System.Windows.Forms.Button

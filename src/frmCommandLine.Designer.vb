@@ -74,7 +74,7 @@ Partial Class frmCommandLine
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
-        Call ldr.a.load_resources(Me)
+        Call ldr.FormResourceLoader.load_resources(Me)
 
     End Sub
     Friend WithEvents txtCommandLine As System.Windows.Forms.TextBox

@@ -498,10 +498,10 @@ Partial Public Class frmMain
                               Handles Me.Shown
         Call InitStatusBar()
     End Sub
-    Private Sub mnuExit_Click()
+    Private Sub mnuExit_Click() Handles mnuExit.Click
         Me.Close()
     End Sub
-    Private Sub mnuAOT_Click()
+    Private Sub mnuAOT_Click() Handles mnuAOT.Click
         If mnuAOT.CheckState = CheckState.Checked Then
             ' The queue window always takes the same always-on-top state as the main window.
             frmQueue.TopMost = True
@@ -511,14 +511,14 @@ Partial Public Class frmMain
             frmQueue.TopMost = False
         End If
     End Sub
-    Private Sub mnuQueue_Click()
+    Private Sub mnuQueue_Click() Handles mnuQueue.Click
         If (mnuQueue.CheckState = CheckState.Checked) Then
             frmQueue.Show()
         Else
             frmQueue.Hide()
         End If
     End Sub
-    Private Sub mnuViewLog_Click()
+    Private Sub mnuViewLog_Click() Handles mnuViewLog.Click
         Dim fiLOG As New IO.FileInfo(AppPath & "\mymp4box_gui.log")
         If fiLOG.Exists = True Then
             Dim pLOG As New Process
@@ -531,7 +531,7 @@ Partial Public Class frmMain
                             MessageBoxDefaultButton.Button1)
         End If
     End Sub
-    Private Sub mnuAbout_Click()
+    Private Sub mnuAbout_Click() Handles mnuAbout.Click
         Dim aboutform = New BGAbout
         With aboutform
             .About(Me)

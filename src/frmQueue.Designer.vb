@@ -275,7 +275,7 @@ Partial Class frmQueue
         Me.StatusStrip1.PerformLayout()
         Me.ResumeLayout(False)
         Me.PerformLayout()
-        ldr.a.load_resources(Me)
+        ldr.FormResourceLoader.load_resources(Me)
 
     End Sub
     Friend WithEvents lstQueue As System.Windows.Forms.ListView
