@@ -120,11 +120,11 @@ Partial Public Class frmMain
                                                             " - " & .Resolution)
                                 lstvExtract.Items.Add(ListView01Item)
 
-                                ' For AVI, extraction uses -avi with a fixed stream selector
+                                ' For AVI, extraction uses -aviraw with a fixed stream selector
                                 ' rather than the MediaInfo track ID; other containers use -raw
                                 ' with that ID.
                                 If Extension = "AVI" Then
-                                    lstExtractCL.Items.Add(" -avi 原始视频 " & Chr(34) & OpenDLG.FileNames(IFile) & Chr(34))
+                                    lstExtractCL.Items.Add(" -aviraw video " & Chr(34) & OpenDLG.FileNames(IFile) & Chr(34))
                                     If Visual > 1 Then
                                         MessageBox.Show("由于 mp4box 的限制, 仅第一个视频流将从 AVI 容器中提取.", Application.ProductName & " " & Application.ProductVersion, MessageBoxButtons.OK, MessageBoxIcon.Information)
                                         ' The row and its command line are already added, so
@@ -182,7 +182,7 @@ Partial Public Class frmMain
                                 lstvExtract.Items.Add(ListView02Item)
 
                                 If Extension = "AVI" Then
-                                    lstExtractCL.Items.Add(" -avi 原始音频 " & Chr(34) & OpenDLG.FileNames(IFile) & Chr(34))
+                                    lstExtractCL.Items.Add(" -aviraw audio " & Chr(34) & OpenDLG.FileNames(IFile) & Chr(34))
                                     If Audio > 1 Then
                                         MessageBox.Show("由于 mp4box 的限制, 仅第一个音频流将从 AVI 容器中提取.", Application.ProductName & " " & Application.ProductVersion, MessageBoxButtons.OK, MessageBoxIcon.Information)
                                         ' As with video, only the first audio stream of an AVI is

@@ -94,11 +94,11 @@ Partial Public Class frmMain
                     Dim objvListItem As New ListViewItem(modShellAndWait.mtVideoFile.FileName, 0)
                     objvListItem.SubItems.Add("视频 - " & modShellAndWait.mtVideoFile.Format & " - " & modShellAndWait.mtVideoFile.Duration & " - " & modShellAndWait.mtVideoFile.Resolution)
                     lstvExtract.Items.Add(objvListItem)
-                    ' AVI streams are addressed by the fixed "-avi" keyword instead of a track ID.
+                    ' AVI streams are addressed by the fixed "-aviraw" keyword instead of a track ID.
                     ' With several streams, the first stream's row and command are added, then the
                     ' message is shown and the loop ends, so an AVI lists at most one video row.
                     If ext = "AVI" Then
-                        lstExtractCL.Items.Add(" -avi 原始视频 """ & Astrmessage(w) & """")
+                        lstExtractCL.Items.Add(" -aviraw video """ & Astrmessage(w) & """")
                         If y > 1 Then
                             MessageBox.Show("由于 mp4box 的限制, 仅第一个视频流将从 AVI 容器中提取.", Application.ProductName & " " & Application.ProductVersion, MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
                             Exit For
@@ -133,7 +133,7 @@ Partial Public Class frmMain
                     lstvExtract.Items.Add(objaListItem)
                     ' Same AVI rule for audio: at most one audio row and command per AVI file.
                     If ext = "AVI" Then
-                        lstExtractCL.Items.Add(" -avi 原始音频 """ & Astrmessage(w) & """")
+                        lstExtractCL.Items.Add(" -aviraw audio """ & Astrmessage(w) & """")
                         If x > 1 Then
                             MessageBox.Show("由于 mp4box 的限制, 仅第一个音频流将从 AVI 容器中提取.", Application.ProductName & " " & Application.ProductVersion, MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
                             Exit For

@@ -149,7 +149,9 @@ Friend Module modShellAndWait
 
 			End If
 			' 命令（可执行文件）
-			.StartInfo.FileName = tShellAndWait.sCommand
+			' The quotes the callers put around the path are taken off, since Process does not start a
+			' quoted FileName.
+			.StartInfo.FileName = tShellAndWait.sCommand.Trim(Chr(34))
 
 			' 参数
 			If String.IsNullOrEmpty(tShellAndWait.sArguments) = False Then
