@@ -937,8 +937,8 @@ Partial Class frmMain
         '
         Me.maskStartDuration.Location = New System.Drawing.Point(120, 87)
         Me.maskStartDuration.Size = New System.Drawing.Size(60, 20)
-        Me.maskStartDuration.Text = "000000"
         Me.maskStartDuration.Mask = "00:00:00"
+        Me.maskStartDuration.Text = "000000"
         Me.maskStartDuration.Name = "maskStartDuration"
         '
         'Label1
@@ -952,8 +952,8 @@ Partial Class frmMain
         '
         Me.maskedEndDuration.Location = New System.Drawing.Point(206, 87)
         Me.maskedEndDuration.Size = New System.Drawing.Size(60, 20)
-        Me.maskedEndDuration.Text = "000000"
         Me.maskedEndDuration.Mask = "00:00:00"
+        Me.maskedEndDuration.Text = "000000"
         Me.maskedEndDuration.Name = "maskedEndDuration"
         '
         'Label2

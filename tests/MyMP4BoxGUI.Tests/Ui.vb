@@ -17,6 +17,12 @@ Public Module Ui
         End Get
     End Property
 
+    Public ReadOnly Property Queue As frmQueue
+        Get
+            Return My_MP4Box_GUI.My.MyProject.Forms.frmQueue
+        End Get
+    End Property
+
     Public Sub Run(ByVal action As Action)
         If mContext Is Nothing Then Start()
         Dim failure As Exception = Nothing
@@ -61,7 +67,8 @@ Public Module Ui
 
     ''' <summary>
     ''' Runs the action and answers each modal box it opens, in order: a DialogResult answers a
-    ''' message box, a string (paths apart by "|") a file dialog. Returns the message texts seen.
+    ''' message box, a string (paths apart by "|") a file dialog, an Action(Of Form) any other modal
+    ''' window. Returns the message texts seen.
     ''' </summary>
     Public Function Answering(ByVal answers() As Object, ByVal action As Action) As List(Of String)
         Dim seen As New List(Of String)
@@ -74,6 +81,8 @@ Public Module Ui
                                        If sType = "MessageBoxForm" Then
                                            seen.Add(CStr(Field(box, "msgbox_text")))
                                            box.DialogResult = If(pending.Count > 0 AndAlso TypeOf pending.Peek() Is DialogResult, CType(pending.Dequeue(), DialogResult), DialogResult.Cancel)
+                                       ElseIf box.Modal AndAlso pending.Count > 0 AndAlso TypeOf pending.Peek() Is Action(Of Form) Then
+                                           CType(pending.Dequeue(), Action(Of Form))(box)
                                        ElseIf sType = "DialogForm" AndAlso TypeOf Field(box, "owner") Is FileDialog Then
                                            Dim dialog As FileDialog = Field(box, "owner")
                                            If pending.Count = 0 OrElse Not TypeOf pending.Peek() Is String Then
