@@ -42,6 +42,7 @@ Public Class CommandLineTests
                        Assert.Equal(" -splits 1024 """ & Media.LongClip & """", shown(2))
                    Finally
                        w.mnuCommandLine.PerformClick()
+                       w.combFPS.SelectedIndex = 0
                    End Try
                End Sub)
         Assert.InRange(Val(Media.Probe(sJoined, "format=duration")(0)), 3.8, 4.3)

@@ -1,38 +1,20 @@
-Imports System.Threading
 Imports My_MP4Box_GUI.MediaInfolib
 
 Public Class StartTests
-    ''' <summary>The program's own start: MyApplication makes frmMain its main window; File > Exit ends it.</summary>
+    ''' <summary>The program's own start (MyApplication.Run, see Ui) opens frmMain with its saved settings.</summary>
     <Fact>
-    Public Sub ProgramOpensTheMainWindowWithSettingsAndExitEndsIt()
-        Dim app As My_MP4Box_GUI.My.MyApplication = Nothing
-        Dim program As New Thread(Sub()
-                                      app = My_MP4Box_GUI.My.MyProject.Application
-                                      app.Run(New String() {})
-                                  End Sub)
-        program.SetApartmentState(ApartmentState.STA)
-        program.Start()
-        Assert.True(SpinWait.SpinUntil(Function() app IsNot Nothing AndAlso app.ApplicationContext IsNot Nothing AndAlso app.ApplicationContext.MainForm IsNot Nothing AndAlso app.ApplicationContext.MainForm.IsHandleCreated, 30000))
-        Dim window As frmMain = app.ApplicationContext.MainForm
-        Dim sStatus As String = Nothing
-        Assert.True(SpinWait.SpinUntil(Function()
-                                           sStatus = window.Invoke(Function() window.sStatusLabel.Text)
-                                           Return sStatus = "欢迎使用 My MP4Box GUI..."
-                                       End Function, 10000), sStatus)
-        window.Invoke(Sub()
-                          Assert.Equal(7, window.combFPS.Items.Count)
-                          Assert.Equal("无更改", window.combFPS.Text)
-                          ' The saved priority (Normal by default) is the one checked.
-                          Assert.True(window.mnuNormal.Checked)
-                          Assert.False(window.mnuHigh.Checked)
-                          Assert.Equal({"混流", "合并", "分割", "分离"}, window.tabMain.TabPages.Cast(Of TabPage).Select(Function(p) p.Text).ToArray())
-                          Assert.StartsWith("My MP4Box GUI ", window.Text)
-                      End Sub)
-        ' Under Mono a close during the welcome texts' waits loses the loop's quit message, so the
-        ' user's Exit comes once the status bar reads ready.
-        Assert.True(SpinWait.SpinUntil(Function() window.Invoke(Function() window.sStatusLabel.Text) = "就绪...", 10000))
-        window.Invoke(Sub() window.mnuExit.PerformClick())
-        Assert.True(program.Join(30000), "the program did not end")
+    Public Sub ProgramOpensTheMainWindowWithItsSettingsAndTheWelcomeText()
+        Ui.Run(Sub()
+                   Assert.Equal("欢迎使用 My MP4Box GUI...", Ui.StartStatus)
+                   Dim w As frmMain = Ui.Main
+                   Assert.Equal(7, w.combFPS.Items.Count)
+                   Assert.Equal("无更改", w.combFPS.Text)
+                   ' The saved priority (Normal by default) is the one checked.
+                   Assert.True(w.mnuNormal.Checked)
+                   Assert.False(w.mnuHigh.Checked)
+                   Assert.Equal({"混流", "合并", "分割", "分离"}, w.tabMain.TabPages.Cast(Of TabPage).Select(Function(p) p.Text).ToArray())
+                   Assert.Equal("My MP4Box GUI 1.0.0", w.Text)
+               End Sub)
     End Sub
 
     <Fact>

@@ -13,7 +13,9 @@ Public Module Ui
     ''' <summary>The program's main window, its default instance on the UI thread.</summary>
     Public ReadOnly Property Main As frmMain
         Get
-            Return My_MP4Box_GUI.My.MyProject.Forms.frmMain
+            Dim window As frmMain = My_MP4Box_GUI.My.MyProject.Forms.frmMain
+            If Not window.IsHandleCreated Then window.Show()
+            Return window
         End Get
     End Property
 
@@ -36,23 +38,47 @@ Public Module Ui
         If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
     End Sub
 
+    ''' <summary>The status bar's text when the tests first reached the started program.</summary>
+    Public StartStatus As String
+    ''' <summary>Set once the program's own message loop has ended (its main window closed).</summary>
+    Public ProgramEnded As Boolean
+
+    ''' <summary>
+    ''' Starts the program as its own start does, through MyApplication.Run, on the UI thread. Once
+    ''' its main window has closed, a plain message loop keeps serving the tests, and Main shows a
+    ''' new main window.
+    ''' </summary>
     Private Sub Start()
         Dim ready As New ManualResetEvent(False)
         Dim ui As New Thread(Sub()
                                  Dim anchor As New Control()
                                  anchor.CreateControl()
                                  mContext = SynchronizationContext.Current
+                                 My_MP4Box_GUI.My.MySettings.Default.Reset()
                                  ready.Set()
+                                 My_MP4Box_GUI.My.MyProject.Application.Run(New String() {})
+                                 ProgramEnded = True
                                  Application.Run()
                              End Sub)
         ui.SetApartmentState(ApartmentState.STA)
         ui.IsBackground = True
         ui.Start()
         ready.WaitOne()
-        Run(Sub()
-                My_MP4Box_GUI.My.MySettings.Default.Reset()
-                Main.Show()
-            End Sub)
+        Run(Sub() StartStatus = Main.sStatusLabel.Text)
+        WaitUntilReady()
+    End Sub
+
+    ''' <summary>
+    ''' Waits, from the test's thread, until the main window's welcome texts are done: a close
+    ''' during their waits would lose the message loop's quit message under Mono.
+    ''' </summary>
+    Public Sub WaitUntilReady()
+        Dim sStatus As String = Nothing
+        Dim dEnd As Date = Now.AddSeconds(30)
+        Do
+            Thread.Sleep(100)
+            mContext.Send(Sub(state) sStatus = Main.sStatusLabel.Text, Nothing)
+        Loop Until sStatus = "就绪..." Or Now > dEnd
     End Sub
 
     ''' <summary>Keeps the message loop going until the condition holds or the time runs out.</summary>
