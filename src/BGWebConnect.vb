@@ -12,6 +12,11 @@ Public Class BGWebConnect
         ' Date:             02/20/2009 - (02/20/2009)
         ' Date modified:    02/20/2009 - (02/20/2009)
         ' ------------------------------------------------------------------------------------------------------------------------
-        Process.Start(sURL)
+        ' Mono does not start a URL through the shell, so on Unix the desktop's xdg-open opens it.
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            Process.Start("xdg-open", sURL)
+        Else
+            Process.Start(sURL)
+        End If
     End Sub
 End Class

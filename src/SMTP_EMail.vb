@@ -13,7 +13,7 @@ Public Class SMTP_EMail
         ' ------------------------------------------------------------------------------------------------------------------------
         Dim rec As New MailMessage()
         Dim oMailAddressFrom As MailAddress = Nothing
-        Dim smtp As SmtpClient = New SmtpClient("smtp-server.gt.rr.com")
+        Dim smtp As SmtpClient = New SmtpClient(My.Settings.SmtpServer)
         Try
             ' A malformed or empty reply address throws here, before anything is sent, and the
             ' catch shows the exception text instead.

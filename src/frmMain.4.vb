@@ -563,9 +563,10 @@ Partial Public Class frmMain
                                         MessageBoxIcon.Question, _
                                         MessageBoxDefaultButton.Button1)
         ' The download page opens whatever the answer is. The donation page opens only on Yes.
-        System.Diagnostics.Process.Start("http://my-mp4box-gui.example/download.html")
+        Dim oWebConnect As New BGWebConnect
+        oWebConnect.Connect("http://my-mp4box-gui.example/download.html")
         If msgboxresult = Windows.Forms.DialogResult.Yes Then
-            System.Diagnostics.Process.Start("http://my-mp4box-gui.example/donate.html")
+            oWebConnect.Connect("http://my-mp4box-gui.example/donate.html")
         End If
     End Sub
     Private Sub MinimizeToTrayToolStripMenuItem_Click(ByVal sender As System.Object, _

@@ -643,6 +643,18 @@ Namespace My
                 Me("frmCommandLinePos") = value
             End Set
         End Property
+        
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("smtp-server.gt.rr.com")>  _
+        Public Property SmtpServer() As String
+            Get
+                Return CType(Me("SmtpServer"),String)
+            End Get
+            Set
+                Me("SmtpServer") = value
+            End Set
+        End Property
     End Class
 End Namespace
 

@@ -96,6 +96,9 @@ Public Module Ui
     ''' message box, a string (paths apart by "|") a file dialog, an Action(Of Form) any other modal
     ''' window. Returns the message texts seen.
     ''' </summary>
+    ''' <summary>The captions of the message boxes answered so far.</summary>
+    Public ReadOnly Captions As New List(Of String)
+
     Public Function Answering(ByVal answers() As Object, ByVal action As Action) As List(Of String)
         Dim seen As New List(Of String)
         Dim pending As New Queue(Of Object)(answers)
@@ -106,6 +109,7 @@ Public Module Ui
                                        Dim sType As String = box.GetType().Name
                                        If sType = "MessageBoxForm" Then
                                            seen.Add(CStr(Field(box, "msgbox_text")))
+                                           Captions.Add(box.Text)
                                            box.DialogResult = If(pending.Count > 0 AndAlso TypeOf pending.Peek() Is DialogResult, CType(pending.Dequeue(), DialogResult), DialogResult.Cancel)
                                        ElseIf box.Modal AndAlso pending.Count > 0 AndAlso TypeOf pending.Peek() Is Action(Of Form) Then
                                            CType(pending.Dequeue(), Action(Of Form))(box)
