@@ -1,6 +1,6 @@
 Public Class CommandLineTests
     ''' <summary>Answers frmCommandLine: keeps the command it shows and presses one of its buttons.</summary>
-    Private Shared Function Press(ByVal shown As List(Of String), ByVal bRun As Boolean) As Action(Of Form)
+    Friend Shared Function Press(ByVal shown As List(Of String), ByVal bRun As Boolean) As Action(Of Form)
         Return Sub(f)
                    Dim dialog As frmCommandLine = CType(f, frmCommandLine)
                    shown.Add(dialog.txtCommandLine.Text)
