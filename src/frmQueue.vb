@@ -20,6 +20,10 @@ Public Class frmQueue
             Me.Left = frmMain.Left
         End If
 
+        ' Mono does not hold a window to its MinimumSize, so a smaller saved size, such as the
+        ' unsaved (0, 0), is raised to it here.
+        Me.Size = New Size(Math.Max(Me.Width, Me.MinimumSize.Width), Math.Max(Me.Height, Me.MinimumSize.Height))
+
         ' A job may still be running when the window is reopened, so the buttons follow Shelled.
         If modShellAndWait.Shelled Then
             btnStart.Enabled = False

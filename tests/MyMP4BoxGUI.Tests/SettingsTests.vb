@@ -64,11 +64,11 @@ Public Class SettingsTests
                    w.mnuExit.PerformClick()
                    Assert.True(w.IsDisposed)
                End Sub)
-        ' The program's shutdown writes the settings to disk (when its own loop has ended); the
-        ' next start reads them from there.
-        Settings.Save()
-        Settings.Reload()
         Ui.Run(Sub()
+                   ' The program's shutdown writes the settings to disk (when its own loop has
+                   ' ended); the next start reads them from there.
+                   Settings.Save()
+                   Settings.Reload()
                    Dim w As frmMain = Ui.Main
                    Assert.Equal(New Point(150, 120), w.Location)
                    Assert.Equal(New Size(700, 300), w.Size)

@@ -54,6 +54,9 @@ Public Module Ui
                                  Dim anchor As New Control()
                                  anchor.CreateControl()
                                  mContext = SynchronizationContext.Current
+                                 ' The program starts as on a machine with no saved settings: Mono keeps
+                                 ' them under XDG_DATA_HOME.
+                                 Environment.SetEnvironmentVariable("XDG_DATA_HOME", Path.Combine(Media.Folder, "settings"))
                                  My_MP4Box_GUI.My.MySettings.Default.Reset()
                                  ready.Set()
                                  My_MP4Box_GUI.My.MyProject.Application.Run(New String() {})
