@@ -1,9 +1,4 @@
 Public Class ExtractTests
-    Private Shared Function LogText(ByVal sName As String) As String
-        Dim sPath As String = Path.Combine(Application.StartupPath, sName)
-        Return If(File.Exists(sPath), File.ReadAllText(sPath), "")
-    End Function
-
     <Fact>
     Public Sub ExtractWritesEachTickedTrackAndMarksBothLogs()
         Ui.Run(Sub()
@@ -12,13 +7,13 @@ Public Class ExtractTests
                    Ui.Drop(w.txtExtract, Media.Clip)
                    Assert.Equal(2, w.lstvExtract.Items.Count)
                    Assert.Equal({"没有要分离的."}, Ui.Answering({DialogResult.OK}, Sub() w.btnExtract.PerformClick()))
-                   Dim iStarts As Integer = Split(LogText("mp4box_log.log"), "*** 开始分离工作").Length
+                   Dim iStarts As Integer = Split(Media.LogText("mp4box_log.log"), "*** 开始分离工作").Length
                    w.lstvExtract.Items(0).Checked = True
                    w.lstvExtract.Items(1).Checked = True
                    Assert.Empty(Ui.Answering({}, Sub() w.btnExtract.PerformClick()))
-                   Assert.Equal(iStarts + 1, Split(LogText("mp4box_log.log"), "*** 开始分离工作").Length)
+                   Assert.Equal(iStarts + 1, Split(Media.LogText("mp4box_log.log"), "*** 开始分离工作").Length)
                    For Each sLog As String In {"mymp4box_gui.log", "mp4box_log.log"}
-                       Dim sText As String = LogText(sLog)
+                       Dim sText As String = Media.LogText(sLog)
                        Assert.True(sText.LastIndexOf("*** 开始分离工作") < sText.LastIndexOf("*** 结束分离工作"), sLog)
                    Next
                End Sub)

@@ -1,9 +1,4 @@
 Public Class LogTests
-    Private Shared Function LogText(ByVal sName As String) As String
-        Dim sPath As String = Path.Combine(Application.StartupPath, sName)
-        Return If(File.Exists(sPath), File.ReadAllText(sPath), "")
-    End Function
-
     <Fact>
     Public Sub EachRunAppendsToBothLogsAndClearEmptiesThem()
         Ui.Run(Sub()
@@ -12,17 +7,17 @@ Public Class LogTests
                    w.btnJoinClear.PerformClick()
                    Ui.Drop(w.lstvJoin, Media.Clip, Media.Clip2)
                    Ui.Answering({Path.Combine(Media.Folder, "logged-join.mp4")}, Sub() w.btnJoinSave.PerformClick())
-                   Dim sGui As String = LogText("mymp4box_gui.log")
-                   Dim sMP4Box As String = LogText("mp4box_log.log")
+                   Dim sGui As String = Media.LogText("mymp4box_gui.log")
+                   Dim sMP4Box As String = Media.LogText("mp4box_log.log")
                    Assert.Empty(Ui.Answering({}, Sub() w.btnJoin.PerformClick()))
-                   Dim sGuiAdded As String = LogText("mymp4box_gui.log").Substring(sGui.Length)
+                   Dim sGuiAdded As String = Media.LogText("mymp4box_gui.log").Substring(sGui.Length)
                    Assert.Contains("状态: 完成", sGuiAdded)
                    Assert.Contains(" -cat """ & Media.Clip2 & """", sGuiAdded)
-                   Assert.Contains("Saved " & Path.Combine(Media.Folder, "logged-join.mp4"), LogText("mp4box_log.log").Substring(sMP4Box.Length))
+                   Assert.Contains("Saved " & Path.Combine(Media.Folder, "logged-join.mp4"), Media.LogText("mp4box_log.log").Substring(sMP4Box.Length))
 
                    Assert.Equal({"真的清除日志文件?", "日志清除成功."}, Ui.Answering({DialogResult.Yes, DialogResult.OK}, Sub() w.mnuClearLogFiles.PerformClick()))
-                   Assert.Equal("", LogText("mymp4box_gui.log"))
-                   Assert.Equal("", LogText("mp4box_log.log"))
+                   Assert.Equal("", Media.LogText("mymp4box_gui.log"))
+                   Assert.Equal("", Media.LogText("mp4box_log.log"))
                End Sub)
     End Sub
 End Class

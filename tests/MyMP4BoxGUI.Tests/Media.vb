@@ -23,6 +23,12 @@ Public Module Media
         Return sPath
     End Function
 
+    ''' <summary>A log beside the program, or "" while there is none.</summary>
+    Public Function LogText(ByVal sName As String) As String
+        Dim sPath As String = Path.Combine(Application.StartupPath, sName)
+        Return If(File.Exists(sPath), File.ReadAllText(sPath), "")
+    End Function
+
     Public Function Text(ByVal sName As String, ByVal sContent As String) As String
         Dim sPath As String = Path.Combine(Folder, sName)
         File.WriteAllText(sPath, sContent)

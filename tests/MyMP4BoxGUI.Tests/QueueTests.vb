@@ -68,17 +68,31 @@ Public Class QueueTests
                End Sub)
     End Sub
 
-    ''' <summary>A job reading a named pipe that nobody writes runs until Abort stops it.</summary>
+    ''' <summary>
+    ''' Opens in the queue a job reading a named pipe that nobody writes, so it runs until aborted.
+    ''' Returns the pipe, for ReleasePipe.
+    ''' </summary>
+    Friend Shared Function QueuePipeJob(ByVal q As frmQueue, ByVal sName As String) As String
+        Dim sPipe As String = Path.Combine(Media.Folder, sName & ".mp4")
+        Media.Tool("mkfifo", """" & sPipe & """")
+        Dim sList As String = Media.Text(sName & ".mgl", "合并| -cat """ & sPipe & """ -new """ & sName & "-out.mp4""|" & sName & "-out.mp4|就绪" & vbCrLf)
+        q.Show()
+        q.btnClear.PerformClick()
+        Ui.Answering({sList}, Sub() q.btnOpen.PerformClick())
+        Return sPipe
+    End Function
+
+    ''' <summary>Lets the orphaned ffmpeg, still waiting on the pipe, read its end.</summary>
+    Friend Shared Sub ReleasePipe(ByVal sPipe As String)
+        Threading.Tasks.Task.Run(Sub() File.OpenWrite(sPipe).Dispose())
+    End Sub
+
     <Fact>
     Public Sub AbortStopsTheRunningJob()
-        Dim sPipe As String = Path.Combine(Media.Folder, "pipe.mp4")
-        Media.Tool("mkfifo", """" & sPipe & """")
-        Dim sList As String = Media.Text("pipe.mgl", "合并| -cat """ & sPipe & """ -new ""pipe-out.mp4""|pipe-out.mp4|就绪" & vbCrLf)
+        Dim sPipe As String = Nothing
         Ui.Run(Sub()
                    Dim q As frmQueue = Ui.Queue
-                   q.Show()
-                   q.btnClear.PerformClick()
-                   Ui.Answering({sList}, Sub() q.btnOpen.PerformClick())
+                   sPipe = QueuePipeJob(q, "pipe")
                    Dim abort As New System.Windows.Forms.Timer With {.Interval = 1500}
                    AddHandler abort.Tick, Sub()
                                               abort.Stop()
@@ -91,7 +105,6 @@ Public Class QueueTests
                    Assert.False(modShellAndWait.Shelled)
                    q.btnClear.PerformClick()
                End Sub)
-        ' Lets the orphaned ffmpeg, still waiting on the pipe, read its end.
-        Threading.Tasks.Task.Run(Sub() File.OpenWrite(sPipe).Dispose())
+        ReleasePipe(sPipe)
     End Sub
 End Class

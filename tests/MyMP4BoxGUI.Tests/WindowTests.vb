@@ -46,18 +46,13 @@ Public Class WindowTests
                End Sub)
     End Sub
 
-    ''' <summary>A queued job reading a named pipe that nobody writes runs until it is aborted.</summary>
     <Fact>
     Public Sub ExitAsksWhileAJobRunsAtTheChosenPriorityAndClosesTheProgramOtherwise()
-        Dim sPipe As String = Path.Combine(Media.Folder, "exit-pipe.mp4")
-        Media.Tool("mkfifo", """" & sPipe & """")
-        Dim sList As String = Media.Text("exit-pipe.mgl", "合并| -cat """ & sPipe & """ -new ""exit-out.mp4""|exit-out.mp4|就绪" & vbCrLf)
+        Dim sPipe As String = Nothing
         Ui.Run(Sub()
                    Dim w As frmMain = Ui.Main
                    Dim q As frmQueue = Ui.Queue
-                   q.Show()
-                   q.btnClear.PerformClick()
-                   Ui.Answering({sList}, Sub() q.btnOpen.PerformClick())
+                   sPipe = QueueTests.QueuePipeJob(q, "exit-pipe")
                    w.mnuHigh.PerformClick()
                    Dim priority As ProcessPriorityClass
                    Dim bStillOpen As Boolean
@@ -81,6 +76,6 @@ Public Class WindowTests
                    Assert.True(w.IsDisposed)
                End Sub)
         Assert.True(Threading.SpinWait.SpinUntil(Function() Ui.ProgramEnded, 10000))
-        Threading.Tasks.Task.Run(Sub() File.OpenWrite(sPipe).Dispose())
+        QueueTests.ReleasePipe(sPipe)
     End Sub
 End Class
