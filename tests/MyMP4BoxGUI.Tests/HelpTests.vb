@@ -3,13 +3,12 @@ Imports System.Text
 Imports System.Text.RegularExpressions
 
 Public Class HelpTests
-    ''' <summary>The browser stand-in (stubs/xdg-open) appends each address to this file.</summary>
-    Public Shared Function Browsed(ByVal action As Action) As String()
+    ''' <summary>The addresses the browser stand-in (stubs/xdg-open) is given, once it has the pages expected.</summary>
+    Public Shared Function Browsed(ByVal iPages As Integer, ByVal action As Action) As String()
         Dim sLog As String = Path.Combine(Media.Folder, "browsed-" & Guid.NewGuid().ToString("N") & ".txt")
         Environment.SetEnvironmentVariable("XDG_OPEN_LOG", sLog)
         action()
-        Ui.Run(Sub() Ui.WaitFor(Function() File.Exists(sLog), 5))
-        Threading.Thread.Sleep(500)
+        Threading.SpinWait.SpinUntil(Function() File.Exists(sLog) AndAlso File.ReadAllLines(sLog).Length >= iPages, 10000)
         Return If(File.Exists(sLog), File.ReadAllLines(sLog), New String() {})
     End Function
 
@@ -25,9 +24,9 @@ Public Class HelpTests
 
     <Fact>
     Public Sub CheckForUpdatesOpensTheDownloadPageAndOnYesTheDonatePage()
-        Dim sNo() As String = Browsed(Sub() Ui.Run(Sub() Ui.Answering({DialogResult.No}, Sub() Ui.Main.mnuCheckUpdate.PerformClick())))
+        Dim sNo() As String = Browsed(1, Sub() Ui.Run(Sub() Ui.Answering({DialogResult.No}, Sub() Ui.Main.mnuCheckUpdate.PerformClick())))
         Assert.Equal({"http://my-mp4box-gui.example/download.html"}, sNo)
-        Dim sYes() As String = Browsed(Sub() Ui.Run(Sub() Ui.Answering({DialogResult.Yes}, Sub() Ui.Main.mnuCheckUpdate.PerformClick())))
+        Dim sYes() As String = Browsed(2, Sub() Ui.Run(Sub() Ui.Answering({DialogResult.Yes}, Sub() Ui.Main.mnuCheckUpdate.PerformClick())))
         ' The two pages open at once, so they may arrive in either order.
         Assert.Equal({"http://my-mp4box-gui.example/donate.html", "http://my-mp4box-gui.example/download.html"}, sYes.OrderBy(Function(s) s))
     End Sub

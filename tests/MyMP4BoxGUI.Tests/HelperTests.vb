@@ -86,7 +86,7 @@ Public Class HelperTests
 
     <Fact>
     Public Sub InfoOpensTheVersionsPage()
-        Dim sOpened() As String = HelpTests.Browsed(Sub() Call New BGInfo().Info("http://my-mp4box-gui.example", 3, 7))
+        Dim sOpened() As String = HelpTests.Browsed(1, Sub() Call New BGInfo().Info("http://my-mp4box-gui.example", 3, 7))
         Assert.Equal({"http://my-mp4box-gui.example/v03n07/v03n07.html"}, sOpened)
     End Sub
 
