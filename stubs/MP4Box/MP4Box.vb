@@ -94,8 +94,9 @@ Module MP4Box
             ff.AddRange({"-i", sFile})
             maps.AddRange({"-map", CStr(iInput)})
             Dim streams() As String = Probe(sFile, Nothing, "stream=index,width,height")
+            Dim sLang As String = If(opts.ContainsKey("lang"), Iso639(opts("lang")), Nothing)
             For Each sStream As String In streams
-                If opts.ContainsKey("lang") Then meta.AddRange({"-metadata:s:" & iStream, "language=" & Iso639(opts("lang"))})
+                If sLang IsNot Nothing Then meta.AddRange({"-metadata:s:" & iStream, "language=" & sLang})
                 If opts.ContainsKey("name") Then meta.AddRange({"-metadata:s:" & iStream, "handler_name=" & opts("name")})
                 If opts.ContainsKey("disabled") Then meta.AddRange({"-disposition:" & iStream, "0"})
                 Dim size() As String = sStream.Split(","c)
@@ -162,8 +163,13 @@ Module MP4Box
         Console.WriteLine("Saved " & sOut)
     End Sub
 
+    ''' <summary>The start of the names written beside the input: its folder and name, then "_".</summary>
+    Private Function OutputBase(ByVal sInput As String) As String
+        Return Path.Combine(Path.GetDirectoryName(Path.GetFullPath(sInput)), Path.GetFileNameWithoutExtension(sInput)) & "_"
+    End Function
+
     Private Sub Split(ByVal sMode As String, ByVal sValue As String, ByVal sInput As String)
-        Dim sBase As String = Path.Combine(Path.GetDirectoryName(Path.GetFullPath(sInput)), Path.GetFileNameWithoutExtension(sInput)) & "_"
+        Dim sBase As String = OutputBase(sInput)
         Dim sExt As String = Path.GetExtension(sInput)
         Select Case sMode
             Case "-split"
@@ -189,7 +195,7 @@ Module MP4Box
     End Sub
 
     Private Sub Extract(ByVal sMode As String, ByVal sValue As String, ByVal sInput As String)
-        Dim sBase As String = Path.Combine(Path.GetDirectoryName(Path.GetFullPath(sInput)), Path.GetFileNameWithoutExtension(sInput)) & "_"
+        Dim sBase As String = OutputBase(sInput)
         Dim sSelect As String
         If sMode = "-aviraw" Then
             sSelect = If(sValue = "audio", "a:0", "v:0")
