@@ -4,8 +4,8 @@ Public Class JoinTests
         Dim sOut As String = Path.Combine(Media.Folder, "joined.mp4")
         Ui.Run(Sub()
                    Dim w As frmMain = Ui.Main
-                   w.btnJoinClear.PerformClick()
                    w.tabMain.SelectedTab = w.tabpJoin
+                   w.btnJoinClear.PerformClick()
                    Assert.Empty(Ui.Answering({Media.Clip & "|" & Media.Clip2}, Sub() w.btnJoinAdd.PerformClick()))
                    Assert.Equal(2, w.lstvJoin.Items.Count)
                    Assert.Equal({Media.Clip, Media.Clip2}, w.lstJoinFile.Items.Cast(Of String).ToArray())
@@ -19,8 +19,8 @@ Public Class JoinTests
     Public Sub JoinChecksResolutionAndReordersAndQueues()
         Ui.Run(Sub()
                    Dim w As frmMain = Ui.Main
-                   w.btnJoinClear.PerformClick()
                    w.tabMain.SelectedTab = w.tabpJoin
+                   w.btnJoinClear.PerformClick()
                    Ui.Drop(w.lstvJoin, Media.Clip)
                    ' A clip of another resolution is added only when the user agrees.
                    Assert.Equal({"分辨率不匹配, 可能会发生错误." & vbCrLf & vbCrLf & "继续添加?"}, Ui.Answering({DialogResult.No}, Sub() Ui.Drop(w.lstvJoin, Media.WideClip)))
