@@ -255,7 +255,7 @@ Public Class cFilenameParse
             If System.IO.File.Exists(sFolder & sFileName) Then
                 Return sFolder & sFileName
             ElseIf System.IO.Path.IsPathRooted(sFolder) _
-                AndAlso sFolder.ToUpper = sVolumn.ToUpper Then
+                AndAlso oFile.RemoveBackslash(sFolder).ToUpper = oFile.RemoveBackslash(sVolumn).ToUpper Then
                 bNotFound = True
                 ' On failure the original path comes back unchanged, so callers must test
                 ' bNotFound, not the return value.

@@ -59,9 +59,11 @@ Public Class frmAdvanced
     End Sub
 
     ''' <summary>
-    ''' Closing a modal dialog without setting DialogResult makes ShowDialog return Cancel.
+    ''' Closing a modal dialog without setting DialogResult makes ShowDialog return Cancel. The
+    ''' saved options are loaded back first, so the cancelled choices are not used or saved.
     ''' </summary>
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
+        Call LoadAdvSettings()
         Me.Close()
     End Sub
 

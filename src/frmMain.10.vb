@@ -164,11 +164,11 @@ Partial Public Class frmMain
         Next
     End Sub
     ''' <summary>
-    ''' CommandLine is only reset when hinting is on. Otherwise these options are appended to
-    ''' whatever it already holds, so the caller must clear it first.
+    ''' CommandLine starts as -hint when hinting is on and empty otherwise, so each split builds
+    ''' only its own command.
     ''' </summary>
     Private Sub CompileSplit(ByVal sStartSecondsTotal As Object, ByVal sEndSecondsTotal As Object, ByVal FileandPath As Object)
-        If mnuHint.Checked = True Then CommandLine = " -hint"
+        If mnuHint.Checked = True Then CommandLine = " -hint" Else CommandLine = String.Empty
         If radioSize.Checked Then
             ' The size box is in megabytes and -splits takes kilobytes, so 700 becomes 716800.
             CommandLine += " -splits " & CStr(numSize.Value * 1024D)

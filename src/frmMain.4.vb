@@ -264,6 +264,20 @@ Partial Public Class frmMain
         Me.Dispose()
         frmQueue.Dispose()
         frmAdvanced.Dispose()
+        ' Under Mono the DoEvents of a wait loop still running can take the quit message of this
+        ' close, so the message loop is ended again once it is idle.
+        AddHandler Application.Idle, AddressOf QuitWhenIdle
+    End Sub
+    Private Sub QuitWhenIdle(ByVal sender As Object, ByVal e As System.EventArgs)
+        ' Mono raises Idle for the loops of every thread; only this window's own thread is meant.
+        If Me.InvokeRequired Then Exit Sub
+        ' While the program's own loop still runs for this window, the quit is posted at each idle
+        ' until a loop that ends on it takes it. Without a main form it goes to the thread itself.
+        ' Once a new main window runs, this close is over.
+        With My.Application.ApplicationContext
+            If .MainForm Is Me Then .MainForm = Nothing
+            If .MainForm Is Nothing Then Application.ExitThread() Else RemoveHandler Application.Idle, AddressOf QuitWhenIdle
+        End With
     End Sub
     Private Sub frmMain_Load(ByVal sender As System.Object, _
                              ByVal e As System.EventArgs) _

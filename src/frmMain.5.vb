@@ -14,7 +14,6 @@ Partial Public Class frmMain
 
     Private Sub btnJoinAdd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnJoinAdd.Click
         Dim i As Integer
-        Dim itemCount As Integer = lstJoinFile.Items.Count
         Dim result As DialogResult
         Dim MI_Join As MediaInfo
         Dim m_JoinString As String = String.Empty
@@ -93,9 +92,9 @@ Partial Public Class frmMain
                     Dim bResolution As Boolean = True
                     Dim bFormat As Boolean = True
 
-                    ' The new file is compared with the entries counted in itemCount, which was
-                    ' read once before the dialog opened.
-                    For i = 0 To itemCount - 1
+                    ' The new file is compared with every entry in the list, those added from
+                    ' this same selection included.
+                    For i = 0 To lstJoinFile.Items.Count - 1
                         If Not lstJoinResolution.Items(i) = mtVideoFile.Resolution Then
                             bResolution = False
                         End If

@@ -17,14 +17,14 @@ Partial Public Class frmMain
         'A collection of "files" to import (come in the form of strings).
         Dim TotalFiles() As String = e.Data.GetData(DataFormats.FileDrop)
 
-        'First check how many items are currently on our list
-        Dim NumberOfItemsInList As Integer = Me.lstFile.Items.Count
-
         'Reset what kind of file we have
         Dim myFileExt As String = "*.idx;*.srt;*.ttxt;*.264;*.aac;*.h264;*.cmp;*.ac3;*.mp3;*.m4a;*.m4v;*.m1v;*.m2v;*.263;*.h263;*.26l;*.h26l;*.avi;*.mp4;*.m2t;*.ts;*.mpg;*.mpeg;*.vob;*.f4v;*.flv|所有文件 (*.*)|*.*"
 
         'This loops through all the files and adds those that are streamable to the mux list.
         For i As Integer = 0 To TotalFiles.Count - 1
+            'First check how many items are currently on our list
+            Dim NumberOfItemsInList As Integer = Me.lstFile.Items.Count
+
             'Get our file path
             Dim FilePath As String = TotalFiles(i)
 
@@ -381,9 +381,6 @@ Partial Public Class frmMain
         'A collection of "files" to import (come in the form of strings).
         Dim TotalFiles() As String = e.Data.GetData(DataFormats.FileDrop)
 
-        'First check how many items are currently on our list
-        Dim NumberOfItemsInList As Integer = Me.lstJoinFile.Items.Count
-
         'Each reset
         Dim AddLine As String = String.Empty
 
@@ -396,6 +393,9 @@ Partial Public Class frmMain
         For i As Integer = 0 To TotalFiles.Count - 1
             'Base building mp4box str
             AddLine = """" & AppPath & "tools\MP4Box.exe" & """"
+
+            'First check how many items are currently on our list
+            Dim NumberOfItemsInList As Integer = Me.lstJoinFile.Items.Count
 
             'Keep the interface responsive
             Application.DoEvents()
@@ -456,8 +456,7 @@ Partial Public Class frmMain
             Dim ResolutionCheck As Boolean = True
             Dim FormatCheck As Boolean = True
 
-            ' Only rows present before this drop are compared, since NumberOfItemsInList is read
-            ' once and not updated inside the loop.
+            ' Every row in the list is compared, those added from this same drop included.
             For x As Integer = 0 To NumberOfItemsInList - 1
                 'Check if resolution matches previous files
                 If Not lstJoinResolution.Items.Item(x) = mtVideoFile.Resolution Then

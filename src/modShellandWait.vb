@@ -374,8 +374,8 @@ Friend Module modShellAndWait
 			' 写入数据到日志文件
 
 			Print(lFn, "开始: " & Format(tShellAndWait.dStart, "general date") & ", ")
-			Print(lFn, "结束: " & Format(tShellAndWait.dFinish, "general date") & ", ")
-			Print(lFn, "差异: " & Format(tShellAndWait.dDiff, "HH:mm:ss") & ", " & "状态: 已中止" & vbNewLine)
+			Print(lFn, "结束: " & Format(tShellAndWait.dTerminated, "general date") & ", ")
+			Print(lFn, "差异: " & Format(Date.FromOADate(tShellAndWait.dTerminated.ToOADate - tShellAndWait.dStart.ToOADate), "HH:mm:ss") & ", " & "状态: 已中止" & vbNewLine)
 
 			Print(lFn, "命令行: ")
 			PrintLine(lFn, tShellAndWait.sCommand & Replace(tShellAndWait.sArguments, " -itags tool=""" & Application.ProductName & " " & Application.ProductVersion & " <http://project-home.example>""", "") & vbNewLine)

@@ -41,7 +41,7 @@ public class FormResourceLoader
           exit sub
         end if
 
-        dim rs as new ResourceSet(st)
+        dim rs as new ResourceSet(new System.Resources.Extensions.DeserializingResourceReader(st))
         dim en as IDictionaryEnumerator = rs.GetEnumerator()
 
         '' we have to read the entire ResourceSet immediately into 

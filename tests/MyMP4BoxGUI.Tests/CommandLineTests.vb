@@ -40,6 +40,9 @@ Public Class CommandLineTests
                        w.numSize.Value = 1
                        Assert.Empty(Ui.Answering({Press(shown, False)}, Sub() w.btnSplit.PerformClick()))
                        Assert.Equal(" -splits 1024 """ & Media.LongClip & """", shown(2))
+                       ' A second split shows its own command only.
+                       Ui.Answering({Press(shown, False)}, Sub() w.btnSplit.PerformClick())
+                       Assert.Equal(shown(2), shown(3))
                    Finally
                        w.mnuCommandLine.PerformClick()
                        w.combFPS.SelectedIndex = 0

@@ -67,7 +67,7 @@ Public Class HelperTests
     End Sub
 
     <Fact>
-    Public Sub FilenameParseSplitsAPathAndFindsAFileInAParentFolder()
+    Public Sub FilenameParseSplitsAPathAndFindsAFileInAParentFolderOrEndsAtTheRoot()
         Dim parse As New cFilenameParse With {.sFolderAndName = "/videos/holiday.part1.mp4"}
         Assert.Equal("/videos", parse.sFolder)
         Assert.Equal("holiday.part1.mp4", parse.sName)
@@ -82,6 +82,12 @@ Public Class HelperTests
         Dim sFound As String = parse.FindFileInFolderOrParent(Path.Combine(sDeep, "wanted.txt"), bNotFound)
         Assert.False(bNotFound)
         Assert.Equal(sWanted, sFound.Replace("\", "/"))
+
+        Dim sMissing As String = Path.Combine(sDeep, "missing.txt")
+        Dim search As Threading.Tasks.Task(Of String) = Threading.Tasks.Task.Run(Function() parse.FindFileInFolderOrParent(sMissing, bNotFound))
+        Assert.True(search.Wait(10000))
+        Assert.True(bNotFound)
+        Assert.Equal(sMissing, search.Result)
     End Sub
 
     <Fact>
@@ -94,10 +100,10 @@ Public Class HelperTests
     Public Sub ResourceLoaderPutsAFormsOwnResourcesBack()
         Ui.Run(Sub()
                    Dim queue As New frmQueue
-                   queue.Icon = Nothing
+                   queue.Icon = SystemIcons.Error
                    ldr.FormResourceLoader.load_resources(queue)
-                   Assert.NotNull(queue.Icon)
-                   Assert.Equal(16, queue.Icon.Width)
+                   Assert.NotSame(SystemIcons.Error, queue.Icon)
+                   Assert.Equal(CType(New ComponentModel.ComponentResourceManager(GetType(frmQueue)).GetObject("$this.Icon"), Icon).Size, queue.Icon.Size)
                    queue.Dispose()
                End Sub)
     End Sub

@@ -21,11 +21,13 @@ Public Class JoinTests
                    Dim w As frmMain = Ui.Main
                    w.tabMain.SelectedTab = w.tabpJoin
                    w.btnJoinClear.PerformClick()
-                   Ui.Drop(w.lstvJoin, Media.Clip)
-                   ' A clip of another resolution is added only when the user agrees.
-                   Assert.Equal({"分辨率不匹配, 可能会发生错误." & vbCrLf & vbCrLf & "继续添加?"}, Ui.Answering({DialogResult.No}, Sub() Ui.Drop(w.lstvJoin, Media.WideClip)))
+                   ' A clip of another resolution, even one picked or dropped with the first, is
+                   ' added only when the user agrees.
+                   Dim sQuestion As String = "分辨率不匹配, 可能会发生错误." & vbCrLf & vbCrLf & "继续添加?"
+                   Assert.Equal({sQuestion}, Ui.Answering({Media.Clip & "|" & Media.WideClip, DialogResult.No}, Sub() w.btnJoinAdd.PerformClick()))
                    Assert.Equal(1, w.lstJoinFile.Items.Count)
-                   Ui.Answering({DialogResult.Yes}, Sub() Ui.Drop(w.lstvJoin, Media.WideClip))
+                   w.btnJoinClear.PerformClick()
+                   Assert.Equal({sQuestion}, Ui.Answering({DialogResult.Yes}, Sub() Ui.Drop(w.lstvJoin, Media.Clip, Media.WideClip)))
                    Assert.Equal({"160 x 120 pixels", "320 x 240 pixels"}, w.lstJoinResolution.Items.Cast(Of String).ToArray())
                    ' Down moves the selected clip in the visible list and in the file list alike.
                    w.lstvJoin.Items(0).Selected = True

@@ -28,7 +28,7 @@ Public Class MuxTests
     End Sub
 
     <Fact>
-    Public Sub MuxRefusesAnEmptyListAndAudioBeforeVideo()
+    Public Sub MuxRefusesAnEmptyListAndAudioBeforeVideoButTakesBothDroppedTogether()
         Ui.Run(Sub()
                    Dim w As frmMain = Ui.Main
                    w.tabMain.SelectedTab = w.tabpMux
@@ -37,6 +37,8 @@ Public Class MuxTests
                    Assert.Equal({"首先添加视频流."}, Ui.Answering({DialogResult.OK}, Sub() Ui.Drop(w.lstvMux, Media.Audio)))
                    Assert.Empty(w.lstvMux.Items)
                    Assert.Empty(w.lstFile.Items)
+                   Assert.Empty(Ui.Answering({}, Sub() Ui.Drop(w.lstvMux, Media.Video, Media.Audio)))
+                   Assert.Equal({Media.Video, Media.Audio}, w.lstFile.Items.Cast(Of String).ToArray())
                End Sub)
     End Sub
 End Class

@@ -106,5 +106,9 @@ Public Class QueueTests
                    q.btnClear.PerformClick()
                End Sub)
         ReleasePipe(sPipe)
+        ' The log entry ends at the abort, about 1.5 s after its start.
+        Dim entry As Match = Regex.Matches(Media.LogText("mymp4box_gui.log"), "开始: (.+?), 结束: (.+?), 差异: (.+?), 状态: 已中止").Cast(Of Match).Last()
+        Assert.InRange(CDate(entry.Groups(2).Value) - CDate(entry.Groups(1).Value), TimeSpan.FromSeconds(1), TimeSpan.FromSeconds(20))
+        Assert.InRange(TimeSpan.Parse(entry.Groups(3).Value), TimeSpan.FromSeconds(1), TimeSpan.FromSeconds(20))
     End Sub
 End Class

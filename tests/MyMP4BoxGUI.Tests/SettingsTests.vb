@@ -24,7 +24,12 @@ Public Class SettingsTests
                    Assert.True(Settings.Tight)
                    Assert.Equal("Me", Settings.strCPRT)
                    Assert.Equal(2, Settings.Format)
-                   Ui.Answering({Advanced(Sub(d) d.chkFlat.Checked = True, False)}, Sub() w.mnuAdvanced.PerformClick())
+                   ' Cancel keeps nothing: neither the saved settings nor the next command line.
+                   Ui.Answering({Advanced(Sub(d)
+                                              d.chkFlat.Checked = True
+                                              d.chkTight.Checked = False
+                                              d.txtCRight.Text = "Nobody"
+                                          End Sub, False)}, Sub() w.mnuAdvanced.PerformClick())
                    Assert.False(Settings.Flat)
 
                    w.mnuCommandLine.PerformClick()

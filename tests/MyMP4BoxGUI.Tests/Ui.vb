@@ -26,7 +26,7 @@ Public Module Ui
     End Property
 
     Public Sub Run(ByVal action As Action)
-        If mContext Is Nothing Then Start()
+        If mContext Is Nothing Then Start() Else WaitUntilReady()
         Dim failure As Exception = Nothing
         mContext.Send(Sub(state)
                           Try
@@ -40,13 +40,12 @@ Public Module Ui
 
     ''' <summary>The status bar's text when the tests first reached the started program.</summary>
     Public StartStatus As String
-    ''' <summary>Set once the program's own message loop has ended (its main window closed).</summary>
-    Public ProgramEnded As Boolean
+    ''' <summary>How many times the program's own message loop has ended (its main window closed).</summary>
+    Public ProgramEnds As Integer
 
     ''' <summary>
-    ''' Starts the program as its own start does, through MyApplication.Run, on the UI thread. Once
-    ''' its main window has closed, a plain message loop keeps serving the tests, and Main shows a
-    ''' new main window.
+    ''' Starts the program as its own start does, through MyApplication.Run, on the UI thread, and
+    ''' starts it again each time its main window has closed and the run has returned.
     ''' </summary>
     Private Sub Start()
         Dim ready As New ManualResetEvent(False)
@@ -59,21 +58,21 @@ Public Module Ui
                                  Environment.SetEnvironmentVariable("XDG_DATA_HOME", Path.Combine(Media.Folder, "settings"))
                                  My_MP4Box_GUI.My.MySettings.Default.Reset()
                                  ready.Set()
-                                 My_MP4Box_GUI.My.MyProject.Application.Run(New String() {})
-                                 ProgramEnded = True
-                                 Application.Run()
+                                 Do
+                                     My_MP4Box_GUI.My.MyProject.Application.Run(New String() {})
+                                     ProgramEnds += 1
+                                 Loop
                              End Sub)
         ui.SetApartmentState(ApartmentState.STA)
         ui.IsBackground = True
         ui.Start()
         ready.WaitOne()
-        Run(Sub() StartStatus = Main.sStatusLabel.Text)
-        WaitUntilReady()
+        mContext.Send(Sub(state) StartStatus = Main.sStatusLabel.Text, Nothing)
     End Sub
 
     ''' <summary>
-    ''' Waits, from the test's thread, until the main window's welcome texts are done: a close
-    ''' during their waits would lose the message loop's quit message under Mono.
+    ''' Waits, from the test's thread, until the main window's welcome texts are done, so that no
+    ''' test runs inside their waits.
     ''' </summary>
     Public Sub WaitUntilReady()
         Dim sStatus As String = Nothing
@@ -81,7 +80,7 @@ Public Module Ui
         Do
             Thread.Sleep(100)
             mContext.Send(Sub(state) sStatus = Main.sStatusLabel.Text, Nothing)
-        Loop Until sStatus = "就绪..." Or Now > dEnd
+        Loop While (sStatus.StartsWith("欢迎使用") Or sStatus.StartsWith("如果您喜欢")) And Now < dEnd
     End Sub
 
     ''' <summary>Keeps the message loop going until the condition holds or the time runs out.</summary>

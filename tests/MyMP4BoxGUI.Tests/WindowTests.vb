@@ -75,7 +75,34 @@ Public Class WindowTests
                    Assert.Empty(Ui.Answering({}, Sub() w.mnuExit.PerformClick()))
                    Assert.True(w.IsDisposed)
                End Sub)
-        Assert.True(Threading.SpinWait.SpinUntil(Function() Ui.ProgramEnded, 10000))
+        Assert.True(Threading.SpinWait.SpinUntil(Function() Ui.ProgramEnds > 0, 10000))
         QueueTests.ReleasePipe(sPipe)
+    End Sub
+
+    <Fact>
+    Public Sub ExitWhileASplitRunsEndsTheProgramAndSavesItsSettings()
+        Dim iEnds As Integer = Ui.ProgramEnds
+        Ui.Run(Sub()
+                   Dim w As frmMain = Ui.Main
+                   w.tabMain.SelectedTab = w.tabpSplit
+                   Ui.Drop(w.txtSplitOpen, Media.LongClip)
+                   w.radioSize.Checked = True
+                   w.numSize.Value = 1
+                   w.numTime.Value = 33
+                   Dim closer As New System.Windows.Forms.Timer With {.Interval = 20}
+                   AddHandler closer.Tick, Sub()
+                                               If Not modShellAndWait.Shelled Then Return
+                                               closer.Stop()
+                                               w.mnuExit.PerformClick()
+                                           End Sub
+                   closer.Start()
+                   Assert.Contains("中止输出并关闭应用程序?", Ui.Answering({DialogResult.Yes}, Sub() w.btnSplit.PerformClick()))
+                   Assert.True(w.IsDisposed)
+               End Sub)
+        Assert.True(Threading.SpinWait.SpinUntil(Function() Ui.ProgramEnds > iEnds, 10000))
+        Ui.Run(Sub()
+                   My_MP4Box_GUI.My.MySettings.Default.Reload()
+                   Assert.Equal(33, My_MP4Box_GUI.My.MySettings.Default.SplitTime)
+               End Sub)
     End Sub
 End Class
