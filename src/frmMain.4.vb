@@ -272,11 +272,16 @@ Partial Public Class frmMain
         ' Mono raises Idle for the loops of every thread; only this window's own thread is meant.
         If Me.InvokeRequired Then Exit Sub
         ' While the program's own loop still runs for this window, the quit is posted at each idle
-        ' until a loop that ends on it takes it. Without a main form it goes to the thread itself.
-        ' Once a new main window runs, this close is over.
+        ' until a loop that ends on it takes it. Once that loop has ended, this close is over.
         With My.Application.ApplicationContext
-            If .MainForm Is Me Then .MainForm = Nothing
-            If .MainForm Is Nothing Then Application.ExitThread() Else RemoveHandler Application.Idle, AddressOf QuitWhenIdle
+            If .MainForm IsNot Me Then
+                RemoveHandler Application.Idle, AddressOf QuitWhenIdle
+            Else
+                ' Without a main form the quit message goes to the thread itself.
+                .MainForm = Nothing
+                Application.ExitThread()
+                .MainForm = Me
+            End If
         End With
     End Sub
     Private Sub frmMain_Load(ByVal sender As System.Object, _

@@ -644,16 +644,13 @@ Namespace My
             End Set
         End Property
         
-        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("smtp-server.gt.rr.com")>  _
-        Public Property SmtpServer() As String
+        Public ReadOnly Property SmtpServer() As String
             Get
                 Return CType(Me("SmtpServer"),String)
             End Get
-            Set
-                Me("SmtpServer") = value
-            End Set
         End Property
     End Class
 End Namespace

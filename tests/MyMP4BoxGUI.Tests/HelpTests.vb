@@ -89,7 +89,8 @@ Public Class HelpTests
     <Fact>
     Public Sub BugReportArrivesAtTheMailServerAndABadAddressShowsTheError()
         Dim before As Integer = Directory.GetFiles(csMailDir).Length
-        My_MP4Box_GUI.My.MySettings.Default.SmtpServer = "127.0.0.1"
+        ' The setting is application-scoped, read from the entry program's config, here the runner's.
+        My_MP4Box_GUI.My.MySettings.Default("SmtpServer") = "127.0.0.1"
         Ui.Run(Sub()
                    Dim seen As List(Of String) = Ui.Answering({Fill("reporter@example.com", "Crash when muxing"), DialogResult.OK}, Sub() Ui.Main.mnuSendBugReport.PerformClick())
                    Assert.StartsWith("感谢您的错误报告.", seen.Single())

@@ -26,7 +26,15 @@ Public Module Ui
     End Property
 
     Public Sub Run(ByVal action As Action)
-        If mContext Is Nothing Then Start() Else WaitUntilReady()
+        If mContext Is Nothing Then Start()
+        ' A program whose main window has closed is started again, as its user would. The empty
+        ' call first lets a loop that is ending end.
+        mContext.Send(Sub(state) Thread.Yield(), Nothing)
+        If ProgramEnds > mStarts Then
+            mStarts = ProgramEnds
+            mContext.Send(Sub(state) Application.ExitThread(), Nothing)
+        End If
+        WaitUntilReady()
         Dim failure As Exception = Nothing
         mContext.Send(Sub(state)
                           Try
@@ -42,10 +50,10 @@ Public Module Ui
     Public StartStatus As String
     ''' <summary>How many times the program's own message loop has ended (its main window closed).</summary>
     Public ProgramEnds As Integer
+    Private mStarts As Integer
 
     ''' <summary>
-    ''' Starts the program as its own start does, through MyApplication.Run, on the UI thread, and
-    ''' starts it again each time its main window has closed and the run has returned.
+    ''' Starts the program as its own start does, through MyApplication.Run, on the UI thread.
     ''' </summary>
     Private Sub Start()
         Dim ready As New ManualResetEvent(False)
@@ -61,6 +69,8 @@ Public Module Ui
                                  Do
                                      My_MP4Box_GUI.My.MyProject.Application.Run(New String() {})
                                      ProgramEnds += 1
+                                     ' A plain loop serves the tests until Run starts the program again.
+                                     Application.Run()
                                  Loop
                              End Sub)
         ui.SetApartmentState(ApartmentState.STA)
