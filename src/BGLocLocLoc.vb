@@ -617,7 +617,7 @@ Public Class BGLocLocLoc
                 Case sDockLeft
                     ' Docking keeps the form's width for Left and Right and its height for Top and
                     ' Bottom. Only the other dimension is stretched to the work area.
-                    .SetBounds(lWorkAreaLeft, lWorkAreaTop, mfrm.Width, lWorkAreaHeight)
+                    .SetBounds(lWorkAreaLeft, lWorkAreaTop, .Width, lWorkAreaHeight)
                 Case sDockRight
                     .SetBounds(lWorkAreaLeft + lWorkAreaWidth - .Width, _
                     lWorkAreaTop, .Width, lWorkAreaHeight)

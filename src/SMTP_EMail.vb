@@ -41,6 +41,9 @@ Public Class SMTP_EMail
             , MessageBoxIcon.Information _
             , MessageBoxDefaultButton.Button1)
         Finally
+            ' The message and the client are released, and with the client its connection.
+            rec.Dispose()
+            smtp.Dispose()
             smtp = Nothing
             oMailAddressFrom = Nothing
         End Try

@@ -247,6 +247,8 @@ Public Class cFilenameParse
         sVolumn = System.IO.Path.GetPathRoot(sFileNameWithPath)
         sFolder = oFile.AddBackslash(sFolder)
         While Not System.IO.File.Exists(sFolder & sFileName)
+            ' The root, or no folder at all for a bare name, has no parent left to try.
+            If oFile.RemoveBackslash(sFolder).ToUpper = oFile.RemoveBackslash(sVolumn).ToUpper Then Exit While
             ' The trailing separator is stripped first; otherwise GetDirectoryName would return
             ' the same folder and the walk would not climb.
             sFolder = System.IO.Path.GetDirectoryName(oFile.RemoveBackslash(sFolder))

@@ -19,11 +19,11 @@ Partial Public Class frmMain
             If SaveDLG.FileName = String.Empty Then SaveDLG.FileName = Path.GetFullPath(CStr(lstFile.Items.Item(0))) & "-muxed.mp4"
             SetAdvOptions()
             If combFPS.SelectedIndex = 0 Then
-                ' Any minus sign is removed from the delay, so "-500" is passed as 500. Only this
-                ' first track gets an fps value.
-                CommandLine += " -add """ & lstFile.Items.Item(0) & ":fps=" & lstFPS.Items.Item(0) & ":delay=" & Replace(CStr(lstDelay.Items.Item(0)), "-", String.Empty)
+                ' The delay keeps its sign, so "-500" starts the track earlier. Only this first
+                ' track gets an fps value.
+                CommandLine += " -add """ & lstFile.Items.Item(0) & ":fps=" & lstFPS.Items.Item(0) & ":delay=" & CStr(lstDelay.Items.Item(0))
             Else
-                CommandLine += " -add """ & lstFile.Items.Item(0) & ":fps=" & combFPS.Text & ":delay=" & Replace(CStr(lstDelay.Items.Item(0)), "-", String.Empty)
+                CommandLine += " -add """ & lstFile.Items.Item(0) & ":fps=" & combFPS.Text & ":delay=" & CStr(lstDelay.Items.Item(0))
             End If
             ' "Unknown" and "NULL" are the list placeholders for "no language" and "no title"; a
             ' missing title falls back to the file name.
@@ -63,13 +63,13 @@ Partial Public Class frmMain
                         CommandLine += " -add """ & lstFile.Items.Item(i)
                     Else
                         If mnuUseSBTL.Checked = True Then
-                            CommandLine += " -add """ & lstFile.Items.Item(i) & ":hdlr=sbtl:group=2:layer=-1:delay=" & Replace(CStr(lstDelay.Items.Item(i)), "-", String.Empty)
+                            CommandLine += " -add """ & lstFile.Items.Item(i) & ":hdlr=sbtl:group=2:layer=-1:delay=" & CStr(lstDelay.Items.Item(i))
                             If lstLang.Items.Item(i) <> "Unknown" Then CommandLine += ":lang=" & lstLang.Items.Item(i)
                             ' With sbtl handling on, subtitles share group 2 and only the first
                             ' one stays enabled.
                             If lngSubs >= 2 Then CommandLine += ":disabled"
                         Else
-                            CommandLine += " -add """ & lstFile.Items.Item(i) & ":delay=" & Replace(CStr(lstDelay.Items.Item(i)), "-", String.Empty)
+                            CommandLine += " -add """ & lstFile.Items.Item(i) & ":delay=" & CStr(lstDelay.Items.Item(i))
                             If lstLang.Items.Item(i) <> "Unknown" Then CommandLine += ":lang=" & lstLang.Items.Item(i)
                         End If
                     End If
@@ -96,19 +96,19 @@ Partial Public Class frmMain
                     End If
                 Else
                     If lngAudio = 0 Then
-                        CommandLine += " -add """ & lstFile.Items.Item(i) & ":delay=" & Replace(CStr(lstDelay.Items.Item(i)), "-", String.Empty)
+                        CommandLine += " -add """ & lstFile.Items.Item(i) & ":delay=" & CStr(lstDelay.Items.Item(i))
                         If lstLang.Items.Item(i) <> "Unknown" Then CommandLine += ":lang=" & lstLang.Items.Item(i)
                     Else
                         If lngAudio >= 1 Then
                             lngSounds += 1
                             If mnuUseSBTL.Checked = True Then
-                                CommandLine += " -add """ & lstFile.Items.Item(i) & ":group=1:delay=" & Replace(CStr(lstDelay.Items.Item(i)), "-", String.Empty)
+                                CommandLine += " -add """ & lstFile.Items.Item(i) & ":group=1:delay=" & CStr(lstDelay.Items.Item(i))
                                 If lstLang.Items.Item(i) <> "Unknown" Then CommandLine += ":lang=" & lstLang.Items.Item(i)
                                 ' Audio tracks share group 1, and only the first one stays
                                 ' enabled.
                                 If lngSounds >= 2 Then CommandLine += ":disabled"
                             Else
-                                CommandLine += " -add """ & lstFile.Items.Item(i) & ":delay=" & Replace(CStr(lstDelay.Items.Item(i)), "-", String.Empty)
+                                CommandLine += " -add """ & lstFile.Items.Item(i) & ":delay=" & CStr(lstDelay.Items.Item(i))
                                 If lstLang.Items.Item(i) <> "Unknown" Then CommandLine += ":lang=" & lstLang.Items.Item(i)
                             End If
                         End If

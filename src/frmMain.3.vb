@@ -105,7 +105,7 @@ Partial Public Class frmMain
                 ' from all of them by the same index, so any new branch must add to all six.
                 lstvMux.Items.Add(NewLvItem_Video)
                 lstFile.Items.Add(OpenDLG.FileName)
-                If mtVideoFile.FrameRate = String.Empty Then
+                If mtVideoFile.FrameRate = "Unknown" Then
                     lstFPS.Items.Add("NULL")
                 Else
                     lstFPS.Items.Add(mtVideoFile.FrameRate)
@@ -114,10 +114,10 @@ Partial Public Class frmMain
                 lstDelay.Items.Add("0")
                 ' Audio, subtitle and chapter files read the same field from Visual stream 0. When
                 ' it comes back empty, the file name is used as the title.
-                If MyVideo.Get_(StreamKind.Visual, 0, "轨道", InfoKind.Text, InfoKind.Name) = "" Then
+                If MyVideo.Get_(StreamKind.Visual, 0, "Title", InfoKind.Text, InfoKind.Name) = "" Then
                     lstTitle.Items.Add(oFootName)
                 Else
-                    lstTitle.Items.Add(MyVideo.Get_(StreamKind.Visual, 0, "轨道", InfoKind.Text, InfoKind.Name))
+                    lstTitle.Items.Add(MyVideo.Get_(StreamKind.Visual, 0, "Title", InfoKind.Text, InfoKind.Name))
                 End If
                 lstLang.Items.Add("Unknown")
             ElseIf ResultStr > 0 And ResultVideo < 1 Then
@@ -134,7 +134,7 @@ Partial Public Class frmMain
                 End If
                 mtAudioFile.FileName = oFootName
                 mtAudioFile.Format = MyVideo.Get_(StreamKind.Audio, 0, "Format", InfoKind.Text, InfoKind.Name)
-                If mtAudioFile.Format = "MPEG 音频" Then
+                If mtAudioFile.Format = "MPEG Audio" Then
                     mtAudioFile.Format = "MP3"
                 End If
                 mtAudioFile.Duration = MyVideo.Get_(StreamKind.Audio, 0, "Duration/String", InfoKind.Text, InfoKind.Name)
@@ -178,10 +178,10 @@ Partial Public Class frmMain
                 lstFPS.Items.Add("NULL")
 
                 lstDelay.Items.Add("0")
-                If MyVideo.Get_(StreamKind.Visual, 0, "轨道", InfoKind.Text, InfoKind.Name) = "" Then
+                If MyVideo.Get_(StreamKind.Audio, 0, "Title", InfoKind.Text, InfoKind.Name) = "" Then
                     lstTitle.Items.Add(oFootName)
                 Else
-                    lstTitle.Items.Add(MyVideo.Get_(StreamKind.Visual, 0, "轨道", InfoKind.Text, InfoKind.Name))
+                    lstTitle.Items.Add(MyVideo.Get_(StreamKind.Audio, 0, "Title", InfoKind.Text, InfoKind.Name))
                 End If
                 lstLang.Items.Add(mtAudioFile.Language)
             ElseIf UCase(outExt) = "SRT" Or UCase(outExt) = "IDX" Or UCase(outExt) = "TTXT" Then
@@ -231,15 +231,16 @@ Partial Public Class frmMain
                         'move IDX file to temp dir
                         Try
                             ' Every dot in the file name becomes an underscore and ".idx" is
-                            ' appended. So "movie.en.idx" is copied as "movie_en_idx.idx" in the
-                            ' temp folder, and its companion as "movie_en_idx.sub".
+                            ' appended. So "movie.en.idx" is copied, over an earlier copy, as
+                            ' "movie_en_idx.idx" in the temp folder, and its companion as
+                            ' "movie_en_idx.sub".
                             oFName = System.IO.Path.GetTempPath() & Replace(oFootName, ".", "_") & ".idx"
-                            File.Copy(OpenDLG.FileName, oFName)
+                            File.Copy(OpenDLG.FileName, oFName, True)
                             Dim tmpFilename As String = Replace(oFName, ".idx", ".sub")
                             ' A .sub already present under the temp name is reused and not copied
                             ' again.
                             If File.Exists(tmpFilename) = False Then
-                                File.Copy(Replace(OpenDLG.FileName, ".idx", ".sub"), tmpFilename)
+                                File.Copy(Replace(OpenDLG.FileName, ".idx", ".sub", , , CompareMethod.Text), tmpFilename)
                             End If
                         Catch ex As Exception
                             MessageBox.Show("创建临时文件时出错." _
@@ -254,6 +255,9 @@ Partial Public Class frmMain
                                 & System.Windows.Forms.Application.ProductVersion,
                                 MessageBoxButtons.OK,
                                 MessageBoxIcon.Information)
+                            ' Without both copies there is nothing to mux, so no row is added.
+                            MyVideo.Close()
+                            Exit Sub
                         End Try
                     End If
                     mtTextFile.Format = "IDX/SUB"
@@ -281,10 +285,10 @@ Partial Public Class frmMain
                 ' Non-video rows hold "NULL" in lstFPS only to keep the lists aligned.
                 lstFPS.Items.Add("NULL")
                 lstDelay.Items.Add("0")
-                If MyVideo.Get_(StreamKind.Visual, 0, "轨道", InfoKind.Text, InfoKind.Name) = "" Then
+                If MyVideo.Get_(StreamKind.Visual, 0, "Title", InfoKind.Text, InfoKind.Name) = "" Then
                     lstTitle.Items.Add(oFootName)
                 Else
-                    lstTitle.Items.Add(MyVideo.Get_(StreamKind.Visual, 0, "轨道", InfoKind.Text, InfoKind.Name))
+                    lstTitle.Items.Add(MyVideo.Get_(StreamKind.Visual, 0, "Title", InfoKind.Text, InfoKind.Name))
                 End If
                 lstLang.Items.Add(mtTextFile.Language)
             ElseIf UCase(outExt) = "XML" Or UCase(outExt) = "OGG" Or UCase(outExt) = "OGM" Or UCase(outExt) = "TXT" Or UCase(outExt) = "TTXT" Then
@@ -308,10 +312,10 @@ Partial Public Class frmMain
                 lstFile.Items.Add(oFName)
                 lstFPS.Items.Add("NULL")
                 lstDelay.Items.Add("0")
-                If MyVideo.Get_(StreamKind.Visual, 0, "轨道", InfoKind.Text, InfoKind.Name) = "" Then
+                If MyVideo.Get_(StreamKind.Visual, 0, "Title", InfoKind.Text, InfoKind.Name) = "" Then
                     lstTitle.Items.Add(oFootName)
                 Else
-                    lstTitle.Items.Add(MyVideo.Get_(StreamKind.Visual, 0, "轨道", InfoKind.Text, InfoKind.Name))
+                    lstTitle.Items.Add(MyVideo.Get_(StreamKind.Visual, 0, "Title", InfoKind.Text, InfoKind.Name))
                 End If
                 lstLang.Items.Add(mtChapterFile.Language)
             Else

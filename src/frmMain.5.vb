@@ -232,7 +232,8 @@ Partial Public Class frmMain
                         .Items(x).SubItems(i).Text = s
                     Next
 
-                    ' Move focus to item that moved
+                    ' Move focus to item that moved; the row it left is no longer selected
+                    .Items(x).Selected = False
                     .Items(x - 1).Selected = True
                 End If
             Else
@@ -249,7 +250,8 @@ Partial Public Class frmMain
                         .Items(x + 1).SubItems(i).Text = .Items(x).SubItems(i).Text
                         .Items(x).SubItems(i).Text = s
                     Next
-                    ' Move focus to item that moved
+                    ' Move focus to item that moved; the row it left is no longer selected
+                    .Items(x).Selected = False
                     .Items(x + 1).Selected = True
                 End If
             End If

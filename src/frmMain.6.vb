@@ -263,6 +263,11 @@ Partial Public Class frmMain
             StartExtract()
         End If
 
+        ' As while files are read, nothing new is opened or started while the tracks run.
+        btnExtractOpen.Enabled = False
+        btnExtract.Enabled = False
+        txtExtract.AllowDrop = False
+
         ' Each checked row runs the command line at the same index in lstExtractCL, so the two
         ' lists must stay in step: every row added to lstvExtract gets exactly one command line,
         ' in the same order.
@@ -284,6 +289,9 @@ Partial Public Class frmMain
                 End While
             End If
         Next
+        btnExtractOpen.Enabled = True
+        btnExtract.Enabled = True
+        txtExtract.AllowDrop = True
 
         If mnuLogFile.Checked = True Then
             EndExtract()
@@ -517,8 +525,8 @@ Partial Public Class frmMain
             End If
 
             ' m_length is in minutes, so it is scaled to seconds. Both ends must lie strictly
-            ' before the end of the file.
-            If iStartSeconds >= m_length * 60 Or iEndSeconds >= m_length * 60 Then
+            ' before the end of the file, where its length is known.
+            If m_length > 0 And (iStartSeconds >= m_length * 60 Or iEndSeconds >= m_length * 60) Then
                 MessageBox.Show("选择的持续时间大于文件的持续时间.", Application.ProductName & " " & Application.ProductVersion, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
             End If

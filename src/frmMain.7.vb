@@ -66,155 +66,154 @@ Partial Public Class frmMain
     ''' ISO 639-1 codes.
     ''' </summary>
     Private Sub mnuLangENG_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLangENG.Click
-        ' With nothing selected the loop body never runs, so SelectedIndices.Item(0) is never read
-        ' on an empty selection.
+        ' Every selected row gets the language; with nothing selected the loop body never runs.
         For Each item As ListViewItem In Me.lstvMux.SelectedItems
-            Me.lstLang.Items(Me.lstvMux.SelectedIndices.Item(0)) = "en"
+            Me.lstLang.Items(item.Index) = "en"
         Next
 
     End Sub
 
     Private Sub mnuLangSPA_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLangSPA.Click
         For Each item As ListViewItem In Me.lstvMux.SelectedItems
-            Me.lstLang.Items(Me.lstvMux.SelectedIndices.Item(0)) = "es"
+            Me.lstLang.Items(item.Index) = "es"
         Next
     End Sub
 
     Private Sub mnuLangFRE_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLangFRE.Click
         For Each item As ListViewItem In Me.lstvMux.SelectedItems
-            Me.lstLang.Items(Me.lstvMux.SelectedIndices.Item(0)) = "fr"
+            Me.lstLang.Items(item.Index) = "fr"
         Next
     End Sub
 
 
     Private Sub mnuLangARA_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLangARA.Click
         For Each item As ListViewItem In Me.lstvMux.SelectedItems
-            Me.lstLang.Items(Me.lstvMux.SelectedIndices.Item(0)) = "ar"
+            Me.lstLang.Items(item.Index) = "ar"
         Next
     End Sub
 
 
     Private Sub mnuLangCHI_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLangCHI.Click
         For Each item As ListViewItem In Me.lstvMux.SelectedItems
-            Me.lstLang.Items(Me.lstvMux.SelectedIndices.Item(0)) = "zh"
+            Me.lstLang.Items(item.Index) = "zh"
         Next
     End Sub
 
 
     Private Sub mnuLangSCR_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLangSCR.Click
         For Each item As ListViewItem In Me.lstvMux.SelectedItems
-            Me.lstLang.Items(Me.lstvMux.SelectedIndices.Item(0)) = "hr"
+            Me.lstLang.Items(item.Index) = "hr"
         Next
     End Sub
 
 
     Private Sub mnuLangCZE_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLangCZE.Click
         For Each item As ListViewItem In Me.lstvMux.SelectedItems
-            Me.lstLang.Items(Me.lstvMux.SelectedIndices.Item(0)) = "cs"
+            Me.lstLang.Items(item.Index) = "cs"
         Next
     End Sub
 
 
     Private Sub mnuLangDUT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLangDUT.Click
         For Each item As ListViewItem In Me.lstvMux.SelectedItems
-            Me.lstLang.Items(Me.lstvMux.SelectedIndices.Item(0)) = "nl"
+            Me.lstLang.Items(item.Index) = "nl"
         Next
     End Sub
 
 
     Private Sub mnuLangGER_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLangGER.Click
         For Each item As ListViewItem In Me.lstvMux.SelectedItems
-            Me.lstLang.Items(Me.lstvMux.SelectedIndices.Item(0)) = "de"
+            Me.lstLang.Items(item.Index) = "de"
         Next
     End Sub
 
     Private Sub mnuLangGRE_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLangGRE.Click
         For Each item As ListViewItem In Me.lstvMux.SelectedItems
-            Me.lstLang.Items(Me.lstvMux.SelectedIndices.Item(0)) = "el"
+            Me.lstLang.Items(item.Index) = "el"
         Next
     End Sub
 
 
     Private Sub mnuLangITA_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLangITA.Click
         For Each item As ListViewItem In Me.lstvMux.SelectedItems
-            Me.lstLang.Items(Me.lstvMux.SelectedIndices.Item(0)) = "it"
+            Me.lstLang.Items(item.Index) = "it"
         Next
     End Sub
 
 
     Private Sub mnuLangJPN_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLangJPN.Click
         For Each item As ListViewItem In Me.lstvMux.SelectedItems
-            Me.lstLang.Items(Me.lstvMux.SelectedIndices.Item(0)) = "ja"
+            Me.lstLang.Items(item.Index) = "ja"
         Next
     End Sub
 
 
     Private Sub mnuLangKOR_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLangKOR.Click
         For Each item As ListViewItem In Me.lstvMux.SelectedItems
-            Me.lstLang.Items(Me.lstvMux.SelectedIndices.Item(0)) = "ko"
+            Me.lstLang.Items(item.Index) = "ko"
         Next
     End Sub
 
 
     Private Sub mnuLangPOR_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLangPOR.Click
         For Each item As ListViewItem In Me.lstvMux.SelectedItems
-            Me.lstLang.Items(Me.lstvMux.SelectedIndices.Item(0)) = "pt"
+            Me.lstLang.Items(item.Index) = "pt"
         Next
     End Sub
 
 
     Private Sub mnuLangRUM_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLangRUM.Click
         For Each item As ListViewItem In Me.lstvMux.SelectedItems
-            Me.lstLang.Items(Me.lstvMux.SelectedIndices.Item(0)) = "ro"
+            Me.lstLang.Items(item.Index) = "ro"
         Next
     End Sub
 
 
     Private Sub mnuLangRUS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLangRUS.Click
         For Each item As ListViewItem In Me.lstvMux.SelectedItems
-            Me.lstLang.Items(Me.lstvMux.SelectedIndices.Item(0)) = "ru"
+            Me.lstLang.Items(item.Index) = "ru"
         Next
     End Sub
 
 
     Private Sub mnuLangSOM_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLangSOM.Click
         For Each item As ListViewItem In Me.lstvMux.SelectedItems
-            Me.lstLang.Items(Me.lstvMux.SelectedIndices.Item(0)) = "so"
+            Me.lstLang.Items(item.Index) = "so"
         Next
     End Sub
 
 
     Private Sub mnuLangVIE_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLangVIE.Click
         For Each item As ListViewItem In Me.lstvMux.SelectedItems
-            Me.lstLang.Items(Me.lstvMux.SelectedIndices.Item(0)) = "vi"
+            Me.lstLang.Items(item.Index) = "vi"
         Next
     End Sub
 
 
     Private Sub mnuLangZUL_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLangZUL.Click
         For Each item As ListViewItem In Me.lstvMux.SelectedItems
-            Me.lstLang.Items(Me.lstvMux.SelectedIndices.Item(0)) = "zu"
+            Me.lstLang.Items(item.Index) = "zu"
         Next
     End Sub
 
 
     Private Sub mnuLangGLE_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLangGLE.Click
         For Each item As ListViewItem In Me.lstvMux.SelectedItems
-            Me.lstLang.Items(Me.lstvMux.SelectedIndices.Item(0)) = "ga"
+            Me.lstLang.Items(item.Index) = "ga"
         Next
     End Sub
 
 
     Private Sub mnuLangHUN_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLangHUN.Click
         For Each item As ListViewItem In Me.lstvMux.SelectedItems
-            Me.lstLang.Items(Me.lstvMux.SelectedIndices.Item(0)) = "hu"
+            Me.lstLang.Items(item.Index) = "hu"
         Next
     End Sub
 
 
     Private Sub mnuLangHIN_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLangHIN.Click
         For Each item As ListViewItem In Me.lstvMux.SelectedItems
-            Me.lstLang.Items(Me.lstvMux.SelectedIndices.Item(0)) = "hi"
+            Me.lstLang.Items(item.Index) = "hi"
         Next
     End Sub
 
@@ -224,28 +223,28 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub numLangNOR_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles numLangNOR.Click
         For Each item As ListViewItem In Me.lstvMux.SelectedItems
-            Me.lstLang.Items(Me.lstvMux.SelectedIndices.Item(0)) = "no"
+            Me.lstLang.Items(item.Index) = "no"
         Next
     End Sub
 
 
     Private Sub mnuLangICE_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLangICE.Click
         For Each item As ListViewItem In Me.lstvMux.SelectedItems
-            Me.lstLang.Items(Me.lstvMux.SelectedIndices.Item(0)) = "is"
+            Me.lstLang.Items(item.Index) = "is"
         Next
     End Sub
 
 
     Private Sub mnuLangSWE_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLangSWE.Click
         For Each item As ListViewItem In Me.lstvMux.SelectedItems
-            Me.lstLang.Items(Me.lstvMux.SelectedIndices.Item(0)) = "sv"
+            Me.lstLang.Items(item.Index) = "sv"
         Next
     End Sub
 
 
     Private Sub mnuLangDAN_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLangDAN.Click
         For Each item As ListViewItem In Me.lstvMux.SelectedItems
-            Me.lstLang.Items(Me.lstvMux.SelectedIndices.Item(0)) = "da"
+            Me.lstLang.Items(item.Index) = "da"
         Next
     End Sub
 #End Region

@@ -107,7 +107,7 @@ Partial Public Class frmMain
                 ' name.
                 Me.lstFile.Items.Add(TotalFiles(i))
                 'Frame Rate
-                If mtVideoFile.FrameRate = String.Empty Then
+                If mtVideoFile.FrameRate = "Unknown" Then
                     Me.lstFPS.Items.Add("NULL")
                 Else
                     Me.lstFPS.Items.Add(mtVideoFile.FrameRate)
@@ -115,11 +115,11 @@ Partial Public Class frmMain
                 'Delay
                 Me.lstDelay.Items.Add("0")
                 'Title
-                If FileInfo.Get_(StreamKind.Visual, 0, "轨道", InfoKind.Text, InfoKind.Name) = "" Then
+                If FileInfo.Get_(StreamKind.Visual, 0, "Title", InfoKind.Text, InfoKind.Name) = "" Then
                     ' The title falls back to the file name when the field is empty.
                     Me.lstTitle.Items.Add(FileName)
                 Else
-                    Me.lstTitle.Items.Add(FileInfo.Get_(StreamKind.Visual, 0, "轨道", InfoKind.Text, InfoKind.Name))
+                    Me.lstTitle.Items.Add(FileInfo.Get_(StreamKind.Visual, 0, "Title", InfoKind.Text, InfoKind.Name))
                 End If
                 'Language
                 Me.lstLang.Items.Add("Unknown")
@@ -137,7 +137,7 @@ Partial Public Class frmMain
                 mtAudioFile.Format = FileInfo.Get_(StreamKind.Audio, 0, "Format", InfoKind.Text, InfoKind.Name)
 
                 'Changes format so it contains MP3
-                If mtAudioFile.Format = "MPEG 音频" Then
+                If mtAudioFile.Format = "MPEG Audio" Then
                     mtAudioFile.Format = "MP3"
                 End If
 
@@ -186,10 +186,10 @@ Partial Public Class frmMain
                 'Delay
                 Me.lstDelay.Items.Add("0")
                 'Title
-                If FileInfo.Get_(StreamKind.Visual, 0, "轨道", InfoKind.Text, InfoKind.Name) = "" Then
+                If FileInfo.Get_(StreamKind.Audio, 0, "Title", InfoKind.Text, InfoKind.Name) = "" Then
                     Me.lstTitle.Items.Add(FileName)
                 Else
-                    Me.lstTitle.Items.Add(FileInfo.Get_(StreamKind.Visual, 0, "轨道", InfoKind.Text, InfoKind.Name))
+                    Me.lstTitle.Items.Add(FileInfo.Get_(StreamKind.Audio, 0, "Title", InfoKind.Text, InfoKind.Name))
                 End If
                 'Language
                 Me.lstLang.Items.Add(mtAudioFile.Language)
@@ -258,8 +258,8 @@ Partial Public Class frmMain
                             'Which would END badly.
                             FilePath = IO.Path.GetTempPath() & Replace(FileName, ".", "_") & ".idx"
 
-                            'Now copy this idx to the temp directory so we can handle it properly.
-                            File.Copy(TotalFiles(i), FilePath)
+                            'Now copy this idx to the temp directory so we can handle it properly (over an earlier copy).
+                            File.Copy(TotalFiles(i), FilePath, True)
 
                             'Path of the associated .sub in the temp directory
                             Dim MySubFilePath As String = Replace(FilePath, ".idx", ".sub")
@@ -267,13 +267,14 @@ Partial Public Class frmMain
                             'Check if the .sub already exisits there (likely on 2nd run)
                             If Not File.Exists(MySubFilePath) Then
                                 'Now copy the .sub file to the same name as the idx filename
-                                File.Copy(Replace(TotalFiles(i), ".idx", ".sub"), MySubFilePath)
+                                File.Copy(Replace(TotalFiles(i), ".idx", ".sub", , , CompareMethod.Text), MySubFilePath)
                             End If
 
                         Catch ex As Exception
-                            ' After a failure FilePath already points into the temp folder, and
-                            ' the row is still added with that path.
+                            ' Without both copies there is nothing to mux, so no row is added.
                             MessageBox.Show("创建临时文件时出错." & vbCrLf & vbCrLf & "原始错误: " & ex.Message, Application.ProductName & " " & Application.ProductVersion, MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
+                            FileInfo.Close()
+                            Exit Sub
                         End Try
                     End If
 
@@ -301,10 +302,10 @@ Partial Public Class frmMain
                 'Delay
                 Me.lstDelay.Items.Add("0")
                 'Title
-                If FileInfo.Get_(StreamKind.Visual, 0, "轨道", InfoKind.Text, InfoKind.Name) = "" Then
+                If FileInfo.Get_(StreamKind.Visual, 0, "Title", InfoKind.Text, InfoKind.Name) = "" Then
                     Me.lstTitle.Items.Add(FileName)
                 Else
-                    Me.lstTitle.Items.Add(FileInfo.Get_(StreamKind.Visual, 0, "轨道", InfoKind.Text, InfoKind.Name))
+                    Me.lstTitle.Items.Add(FileInfo.Get_(StreamKind.Visual, 0, "Title", InfoKind.Text, InfoKind.Name))
                 End If
                 'Language
                 Me.lstLang.Items.Add(mtTextFile.Language)
@@ -344,10 +345,10 @@ Partial Public Class frmMain
                 'Delay
                 Me.lstDelay.Items.Add("0")
                 'Title
-                If FileInfo.Get_(StreamKind.Visual, 0, "轨道", InfoKind.Text, InfoKind.Name) = "" Then
+                If FileInfo.Get_(StreamKind.Visual, 0, "Title", InfoKind.Text, InfoKind.Name) = "" Then
                     Me.lstTitle.Items.Add(FileName)
                 Else
-                    Me.lstTitle.Items.Add(FileInfo.Get_(StreamKind.Visual, 0, "轨道", InfoKind.Text, InfoKind.Name))
+                    Me.lstTitle.Items.Add(FileInfo.Get_(StreamKind.Visual, 0, "Title", InfoKind.Text, InfoKind.Name))
                 End If
                 'Language
                 Me.lstLang.Items.Add(mtChapterFile.Language)

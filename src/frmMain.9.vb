@@ -117,7 +117,7 @@ Partial Public Class frmMain
                     modShellAndWait.mtAudioFile.FileName = s
                     modShellAndWait.mtAudioFile.Format = BasicInfoMP4.Get_(StreamKind.Audio, iAudio, "Format", InfoKind.Text, InfoKind.Name)
                     'set proper value for mp3 content
-                    If modShellAndWait.mtAudioFile.Format = "MPEG 音频" Then modShellAndWait.mtAudioFile.Format = "MP3"
+                    If modShellAndWait.mtAudioFile.Format = "MPEG Audio" Then modShellAndWait.mtAudioFile.Format = "MP3"
                     modShellAndWait.mtAudioFile.Duration = BasicInfoMP4.Get_(StreamKind.Audio, iAudio, "Duration/String", InfoKind.Text, InfoKind.Name)
                     If modShellAndWait.mtAudioFile.Duration = String.Empty Then modShellAndWait.mtAudioFile.Duration = "Unkown"
                     modShellAndWait.mtAudioFile.BitRate = BasicInfoMP4.Get_(StreamKind.Audio, iAudio, "BitRate/String", InfoKind.Text, InfoKind.Name)

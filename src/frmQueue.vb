@@ -27,6 +27,7 @@ Public Class frmQueue
         ' A job may still be running when the window is reopened, so the buttons follow Shelled.
         If modShellAndWait.Shelled Then
             btnStart.Enabled = False
+            btnPause.Enabled = True
             btnAbort.Enabled = True
         Else
             btnStart.Enabled = True
@@ -64,6 +65,14 @@ Public Class frmQueue
                 btnStart.Enabled = False
                 For i2 = 0 To i - 1
                     Application.DoEvents()
+                    ' Paused, the queue waits here before its next job. The Start that ends the
+                    ' pause runs the list from there, and closing the window ends the wait.
+                    If modShellAndWait.bPaused Then
+                        Do While modShellAndWait.bPaused And Not IsDisposed
+                            Application.DoEvents()
+                        Loop
+                        Exit Sub
+                    End If
                     sStatus = lstStatus.Items(i2)
                     ' "Complete" is the stored status key. Rows holding it are skipped, so
                     ' changing this text here but not at 400 makes finished jobs run again.
@@ -73,8 +82,11 @@ Public Class frmQueue
                         lstStatus.Items.Item(i2) = "正在处理"
                         lstQueue.Items.Item(i2).SubItems(2).Text = "正在处理"
                         btnStart.Enabled = False
+                        btnPause.Enabled = True
                         btnAbort.Enabled = True
                         btnOpen.Enabled = False
+                        btnRemove.Enabled = False
+                        btnClear.Enabled = False
                         modShellAndWait.Shelled = True
                         modShellAndWait.mtShellAndWait.bNoTerminate = False
                         modShellAndWait.mtShellAndWait.sLogFile = modShellAndWait.msLogFile
@@ -86,12 +98,15 @@ Public Class frmQueue
                         ' starts, because DoWork reads them from there.
                         BackgroundWorker1.RunWorkerAsync()
                         ' Waiting with DoEvents keeps the window responsive, so Pause, Abort and
-                        ' jobs added during the run are handled before this job returns.
+                        ' jobs added during the run are handled before this job returns; Remove and
+                        ' Clear wait for its end, since its status is written to its row.
                         Do While BackgroundWorker1.IsBusy
                             Application.DoEvents()
                         Loop
 
                         btnOpen.Enabled = True
+                        btnRemove.Enabled = True
+                        btnClear.Enabled = True
                         btnStart.Enabled = True
                         btnPause.Enabled = False
                         btnAbort.Enabled = False

@@ -127,7 +127,8 @@ Friend Module modShellAndWait
 		Shelled = True
 		' -----------------------------------------------------------------------
 
-		' 设置进程对象
+		' 设置进程对象; the previous run's process is released first
+		If tShellAndWait.tProcess.pProcess IsNot Nothing Then tShellAndWait.tProcess.pProcess.Dispose()
 		tShellAndWait.tProcess.pProcess = New Process
 		' 使得事件可以在主窗体中被处理
 		With tShellAndWait.tProcess.pProcess
@@ -167,9 +168,10 @@ Friend Module modShellAndWait
 			Do While lEP
 				' 得到每个行的输出和添加到一个日志变量
 				If .StartInfo.RedirectStandardOutput Then
-					' ReadLine blocks until a full line or end of stream, so only one output line
-					' is read per pass; at end of stream it gives Nothing, which Trim turns into
-					' an empty string and is skipped.
+					' ReadLine blocks until a full line or end of stream, so one output line is
+					' read per pass, and the loop goes on after the exit until all are read; at
+					' end of stream it gives Nothing, which Trim turns into an empty string and is
+					' skipped.
 					tShellAndWait.sThreadOutput = .StandardOutput.ReadLine
 					' InStr returns 0, which equals Nothing, when no match is found, so lines
 					' containing "|" and blank lines are kept out of the log.
@@ -187,7 +189,8 @@ Friend Module modShellAndWait
 						.PriorityClass = ThreadPriority
 					End If
 				Catch ex As Exception
-					MessageBox.Show("无法设置优先级: " & ex.Message, Application.ProductName & " " & Application.ProductVersion, MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+					' A process that has just ended has no priority to set, which is no error.
+					If Not .HasExited Then MessageBox.Show("无法设置优先级: " & ex.Message, Application.ProductName & " " & Application.ProductVersion, MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
 				End Try
 
 
@@ -200,8 +203,8 @@ Friend Module modShellAndWait
 					Exit Do
 				End If
 
-				' 检查线程是否还在执行
-				If .HasExited Then
+				' 检查线程是否还在执行; output still unread is read first
+				If .HasExited AndAlso Not (.StartInfo.RedirectStandardOutput AndAlso Not .StandardOutput.EndOfStream) Then
 					lEP = False
 					Exit Do
 				End If
@@ -255,8 +258,8 @@ Friend Module modShellAndWait
 
 			' 没有指示线程终止时执行
 			If tShellAndWait.bShellAndWaitRunning Then
-				' 显示它, 在中止线程
-				tShellAndWait.tProcess.pProcess.CloseMainWindow()
+				' 显示它, 在中止线程; a tool run hidden has no window to close, so it is killed
+				If Not tShellAndWait.tProcess.pProcess.CloseMainWindow() Then tShellAndWait.tProcess.pProcess.Kill()
 
 				' 设置销毁日期/时间
 				tShellAndWait.bTerminated = True

@@ -50,6 +50,8 @@ public class FormResourceLoader
         while(en.MoveNext())
           resources.Add(en.Key, en.Value)
         end while
+        '' the table holds what is needed, so the set and its stream are closed
+        rs.Close()
         if (resources.Count = 0) then
           exit sub
         end if

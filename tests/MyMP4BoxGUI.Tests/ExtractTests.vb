@@ -10,7 +10,16 @@ Public Class ExtractTests
                    Dim iStarts As Integer = Split(Media.LogText("mp4box_log.log"), "*** 开始分离工作").Length
                    w.lstvExtract.Items(0).Checked = True
                    w.lstvExtract.Items(1).Checked = True
+                   ' Extract pressed again while it runs starts nothing more.
+                   Dim again As New System.Windows.Forms.Timer With {.Interval = 10}
+                   AddHandler again.Tick, Sub()
+                                              If Not w.BackgroundWorker1.IsBusy Then Return
+                                              again.Stop()
+                                              w.btnExtract.PerformClick()
+                                          End Sub
+                   again.Start()
                    Assert.Empty(Ui.Answering({}, Sub() w.btnExtract.PerformClick()))
+                   again.Stop()
                    Assert.Equal(iStarts + 1, Split(Media.LogText("mp4box_log.log"), "*** 开始分离工作").Length)
                    For Each sLog As String In {"mymp4box_gui.log", "mp4box_log.log"}
                        Dim sText As String = Media.LogText(sLog)

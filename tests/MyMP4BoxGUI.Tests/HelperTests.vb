@@ -88,6 +88,15 @@ Public Class HelperTests
         Assert.True(search.Wait(10000))
         Assert.True(bNotFound)
         Assert.Equal(sMissing, search.Result)
+
+        ' A missing file in the root, or named with no folder, is not found either.
+        For Each sAlone As String In {"/missing-" & Guid.NewGuid().ToString("N") & ".txt", "missing-" & Guid.NewGuid().ToString("N") & ".txt"}
+            bNotFound = False
+            search = Threading.Tasks.Task.Run(Function() parse.FindFileInFolderOrParent(sAlone, bNotFound))
+            Assert.True(search.Wait(10000), sAlone)
+            Assert.True(bNotFound, sAlone)
+            Assert.Equal(sAlone, search.Result)
+        Next
     End Sub
 
     <Fact>

@@ -33,6 +33,9 @@ Public Class JoinTests
                    w.lstvJoin.Items(0).Selected = True
                    w.btnJoinDown.PerformClick()
                    Assert.Equal({Media.WideClip, Media.Clip}, w.lstJoinFile.Items.Cast(Of String).ToArray())
+                   ' Pressed again, the moved clip is already last.
+                   w.btnJoinDown.PerformClick()
+                   Assert.Equal({Media.WideClip, Media.Clip}, w.lstJoinFile.Items.Cast(Of String).ToArray())
                    Assert.Equal("wide.mp4", w.lstvJoin.Items(0).Text)
                    Ui.Queue.Show()
                    Ui.Queue.btnClear.PerformClick()

@@ -20,4 +20,14 @@ Public Class LogTests
                    Assert.Equal("", Media.LogText("mp4box_log.log"))
                End Sub)
     End Sub
+
+    ''' <summary>A tool that writes its lines and ends at once: every line reaches the log, and no box is shown.</summary>
+    <Fact>
+    Public Sub RunnerKeepsEveryLineOfAToolThatHasEnded()
+        Ui.Run(Sub()
+                   Dim run As New modShellAndWait.udtShellAndWait With {.sCommand = "/bin/sh", .sArguments = "-c ""seq 1 200"""}
+                   Assert.Empty(Ui.Answering({}, Sub() modShellAndWait.ShellAndWait(run)))
+                   Assert.Equal(Enumerable.Range(1, 200).Select(Function(i) CStr(i)).ToArray(), modShellAndWait.sMp4boxLog.Split({vbNewLine}, StringSplitOptions.RemoveEmptyEntries))
+               End Sub)
+    End Sub
 End Class

@@ -13,7 +13,9 @@ Public Class MuxTests
                    Assert.Equal({"video.mp4", "audio.m4a", "subtitles.srt"}, w.lstvMux.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray())
                    w.lstvMux.Items(1).Selected = True
                    w.scrollbDelay.Value = 500
+                   w.lstvMux.Items(2).Selected = True
                    w.mnuLangGER.PerformClick()
+                   Assert.Equal({"de", "de"}, {CStr(w.lstLang.Items(1)), CStr(w.lstLang.Items(2))})
                    w.mnuTXTTitle.Text = "Sound"
                    Assert.Equal({"0", "500", "0"}, w.lstDelay.Items.Cast(Of Object).Select(Function(o) CStr(o)).ToArray())
                    Assert.Empty(Ui.Answering({sOut}, Sub() w.btnOutput.PerformClick()))
@@ -25,6 +27,25 @@ Public Class MuxTests
         Assert.InRange(Val(audio(0)), 0.45, 0.55)
         Assert.Contains("deu", audio)
         Assert.Contains("Sound", audio)
+    End Sub
+
+    <Fact>
+    Public Sub MuxTakesADottedIndexFileThroughATempCopyWithItsSubFile()
+        Ui.Run(Sub()
+                   Dim w As frmMain = Ui.Main
+                   w.tabMain.SelectedTab = w.tabpMux
+                   w.btnClear.PerformClick()
+                   Ui.Drop(w.lstvMux, Media.Video)
+                   ' Picked, then dropped; the extensions are in upper case.
+                   For Each bDrop As Boolean In {False, True}
+                       Dim sName As String = "S" & Guid.NewGuid().ToString("N") & ".EN"
+                       Dim sIdx As String = Media.Text(sName & ".IDX", "# VobSub index file, v7")
+                       Media.Text(sName & ".SUB", "sub data")
+                       Assert.Empty(Ui.Answering({sIdx}, Sub() If bDrop Then Ui.Drop(w.lstvMux, sIdx) Else w.btnAdd.PerformClick()))
+                       Assert.Equal("sub data", File.ReadAllText(Path.GetTempPath() & sName.Replace(".", "_") & "_IDX.sub"))
+                   Next
+                   Assert.Equal(3, w.lstFile.Items.Count)
+               End Sub)
     End Sub
 
     <Fact>

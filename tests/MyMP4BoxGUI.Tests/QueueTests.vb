@@ -88,6 +88,44 @@ Public Class QueueTests
     End Sub
 
     <Fact>
+    Public Sub PauseHoldsTheQueueAfterTheRunningJobUntilStartIsPressed()
+        Dim sJoined As String = Path.Combine(Media.Folder, "after-pause.mp4")
+        Dim sHeld As String = Nothing
+        Ui.Run(Sub()
+                   Dim q As frmQueue = Ui.Queue
+                   Dim sPipe As String = QueuePipeJob(q, "paused")
+                   Ui.Answering({Media.Text("after-pause.mgl", "合并| -cat """ & Media.Clip & """ -cat """ & Media.Clip2 & """ -new """ & sJoined & """|" & sJoined & "|就绪" & vbCrLf)}, Sub() q.btnOpen.PerformClick())
+                   Dim dEnded As Date = Date.MaxValue
+                   Dim watch As New System.Windows.Forms.Timer With {.Interval = 200}
+                   AddHandler watch.Tick, Sub()
+                                              If q.lstQueue.Items(0).SubItems(2).Text = "正在处理" Then Return
+                                              If dEnded = Date.MaxValue Then dEnded = Now
+                                              If Now < dEnded.AddSeconds(2) Then Return
+                                              watch.Stop()
+                                              sHeld = q.lstQueue.Items(1).SubItems(2).Text
+                                              If sHeld <> "就绪" Then Return
+                                              ' The ended job is removed before Start goes on.
+                                              q.lstQueue.Items(0).Selected = True
+                                              q.btnRemove.PerformClick()
+                                              q.btnStart.PerformClick()
+                                          End Sub
+                   Dim pause As New System.Windows.Forms.Timer With {.Interval = 1500}
+                   AddHandler pause.Tick, Sub()
+                                              pause.Stop()
+                                              q.btnPause.PerformClick()
+                                              ReleasePipe(sPipe)
+                                              watch.Start()
+                                          End Sub
+                   pause.Start()
+                   Ui.Answering({}, Sub() q.btnStart.PerformClick())
+                   Assert.Equal("就绪", sHeld)
+                   Assert.Equal({"合并|" & sJoined & "|Complete"}, Rows(q))
+                   q.btnClear.PerformClick()
+               End Sub)
+        Assert.InRange(Val(Media.Probe(sJoined, "format=duration")(0)), 3.8, 4.3)
+    End Sub
+
+    <Fact>
     Public Sub AbortStopsTheRunningJob()
         Dim sPipe As String = Nothing
         Ui.Run(Sub()
@@ -97,6 +135,10 @@ Public Class QueueTests
                    AddHandler abort.Tick, Sub()
                                               abort.Stop()
                                               Assert.Equal("正在处理", q.lstQueue.Items(0).SubItems(2).Text)
+                                              ' The running job's row stays while it runs.
+                                              q.lstQueue.Items(0).Selected = True
+                                              q.btnRemove.PerformClick()
+                                              q.btnClear.PerformClick()
                                               q.btnAbort.PerformClick()
                                           End Sub
                    abort.Start()
