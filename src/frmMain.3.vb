@@ -112,8 +112,8 @@ Partial Public Class frmMain
                 End If
                 ' Every new track starts with a 0 ms delay.
                 lstDelay.Items.Add("0")
-                ' Audio, subtitle and chapter files read the same field from Visual stream 0. When
-                ' it comes back empty, the file name is used as the title.
+                ' Subtitle and chapter files read the same field from Visual stream 0, audio files
+                ' from their audio stream. When it comes back empty, the file name is the title.
                 If MyVideo.Get_(StreamKind.Visual, 0, "Title", InfoKind.Text, InfoKind.Name) = "" Then
                     lstTitle.Items.Add(oFootName)
                 Else

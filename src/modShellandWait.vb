@@ -204,7 +204,7 @@ Friend Module modShellAndWait
 				End If
 
 				' 检查线程是否还在执行; output still unread is read first
-				If .HasExited AndAlso Not (.StartInfo.RedirectStandardOutput AndAlso Not .StandardOutput.EndOfStream) Then
+				If .HasExited AndAlso (Not .StartInfo.RedirectStandardOutput OrElse .StandardOutput.EndOfStream) Then
 					lEP = False
 					Exit Do
 				End If
