@@ -2,7 +2,7 @@ Public Class BGInfo
     Public Sub Info(ByVal sDomain As String, ByVal iVersion As Integer, ByVal iNumber As Integer)
         ' ------------------------------------------------------------------------------------------------------------------------
         ' Purpose:          This method opens our Web site's information page for a version.
-        ' Example people:   Help -> Info
+        ' Example usage:    Help -> Info
         ' Input parameters: sDomain     String  A valid domain
         '                   iVersion    Integer The program's version
         '                   iNumber     Integer The program's version sub number

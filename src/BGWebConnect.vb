@@ -6,7 +6,7 @@ Public Class BGWebConnect
     Public Sub Connect(ByVal sURL As String, Optional ByVal bNewBrowser As Boolean = True)
         ' ------------------------------------------------------------------------------------------------------------------------
         ' Purpose:          This method opens a Web site.
-        ' Example people:   Open a web site.
+        ' Example usage:    Open a web site.
         ' Input parameters: sURL         String  A site's URL
         ' Return value:     n/a.
         ' Date:             02/20/2009 - (02/20/2009)

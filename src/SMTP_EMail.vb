@@ -4,7 +4,7 @@ Public Class SMTP_EMail
     Public Sub sendMessage(ByVal sFromAddress As String, ByVal sBody As String)
         ' ------------------------------------------------------------------------------------------------------------------------
         ' Purpose:          Send a plain-text bug report message.
-        ' Example people:   SMTP_EMail.sendMessage("reply@address", "The body of the message.")
+        ' Example usage:    SMTP_EMail.sendMessage("reply@address", "The body of the message.")
         ' Input parameters: sFromAddress  The sender's reply address.
         '                   sBody         The message's text.
         ' Return value:     n/a.

@@ -225,7 +225,7 @@ Public Class cFilenameParse
         ' ------------------------------------------------------------------------------------------------------------------------
         ' Purpose:          This method checks for a file.  If it is missing, the parent folders are checked.
         '
-        ' Example people:   sPath = FindFileInFolderOrParent("c:\file.txt", bNotFound)
+        ' Example usage:    sPath = FindFileInFolderOrParent("c:\file.txt", bNotFound)
         '                   If bNotFound Then do not proceed.
         ' Input parameters: sFileName   String  Filename with path, or a file name.
         '                   bNotFound   Boolean File wasn't found

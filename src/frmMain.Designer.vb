@@ -71,7 +71,7 @@ Partial Class frmMain
         Me.mnuLangHUN = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuLangGLE = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuLangHIN = New System.Windows.Forms.ToolStripMenuItem()
-        Me.numLangNOR = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuLangNOR = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuLangICE = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuLangDAN = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuLangSWE = New System.Windows.Forms.ToolStripMenuItem()
@@ -189,7 +189,7 @@ Partial Class frmMain
         '
         'mnuLang
         '
-        Me.mnuLang.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuLangENG, Me.mnuLangSPA, Me.mnuLangFRE, Me.mnuLangARA, Me.mnuLangCHI, Me.mnuLangCZE, Me.mnuLangSCR, Me.mnuLangDUT, Me.mnuLangGER, Me.mnuLangGRE, Me.mnuLangITA, Me.mnuLangJPN, Me.mnuLangKOR, Me.mnuLangPOR, Me.mnuLangRUM, Me.mnuLangRUS, Me.mnuLangSOM, Me.mnuLangVIE, Me.mnuLangZUL, Me.mnuLangHUN, Me.mnuLangGLE, Me.mnuLangHIN, Me.numLangNOR, Me.mnuLangICE, Me.mnuLangDAN, Me.mnuLangSWE})
+        Me.mnuLang.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuLangENG, Me.mnuLangSPA, Me.mnuLangFRE, Me.mnuLangARA, Me.mnuLangCHI, Me.mnuLangCZE, Me.mnuLangSCR, Me.mnuLangDUT, Me.mnuLangGER, Me.mnuLangGRE, Me.mnuLangITA, Me.mnuLangJPN, Me.mnuLangKOR, Me.mnuLangPOR, Me.mnuLangRUM, Me.mnuLangRUS, Me.mnuLangSOM, Me.mnuLangVIE, Me.mnuLangZUL, Me.mnuLangHUN, Me.mnuLangGLE, Me.mnuLangHIN, Me.mnuLangNOR, Me.mnuLangICE, Me.mnuLangDAN, Me.mnuLangSWE})
         '
         'TitleToolStripMenuItem
         '
@@ -544,10 +544,10 @@ Partial Class frmMain
         Me.mnuLangHIN.Name = "mnuLangHIN"
         Me.mnuLangHIN.Text = "印地语"
         '
-        'numLangNOR
+        'mnuLangNOR
         '
-        Me.numLangNOR.Name = "numLangNOR"
-        Me.numLangNOR.Text = "挪威语"
+        Me.mnuLangNOR.Name = "mnuLangNOR"
+        Me.mnuLangNOR.Text = "挪威语"
         '
         'mnuLangICE
         '
@@ -1088,7 +1088,7 @@ Partial Class frmMain
     Friend WithEvents mnuLangHUN As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuLangGLE As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuLangHIN As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents numLangNOR As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuLangNOR As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuLangICE As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuLangDAN As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuLangSWE As System.Windows.Forms.ToolStripMenuItem

@@ -6,7 +6,7 @@ Partial Public Class frmMain
 
 #Region "Events"
     Private Sub btnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd.Click
-        Dim ResultStr As Integer = 0
+        Dim ResultAudio As Integer = 0
         Dim ResultVideo As Integer = 0
         Dim ResultText As Integer = 0
         Dim MyVideo As MediaInfo
@@ -31,8 +31,8 @@ Partial Public Class frmMain
             MyVideo = New MediaInfo
             MyVideo.Open(oFName)
             ' UInteger.MaxValue as the stream number asks MediaInfo how many streams of that kind
-            ' the file holds. ResultStr carries the audio count.
-            ResultStr = MyVideo.Count_Get(StreamKind.Audio, UInteger.MaxValue)
+            ' the file holds.
+            ResultAudio = MyVideo.Count_Get(StreamKind.Audio, UInteger.MaxValue)
             ResultVideo = MyVideo.Count_Get(StreamKind.Visual, UInteger.MaxValue)
             ResultText = MyVideo.Count_Get(StreamKind.Text, UInteger.MaxValue)
 
@@ -120,7 +120,7 @@ Partial Public Class frmMain
                     lstTitle.Items.Add(MyVideo.Get_(StreamKind.Visual, 0, "Title", InfoKind.Text, InfoKind.Name))
                 End If
                 lstLang.Items.Add("Unknown")
-            ElseIf ResultStr > 0 And ResultVideo < 1 Then
+            ElseIf ResultAudio > 0 And ResultVideo < 1 Then
                 If TotalTasks = 0 Then
                     MessageBox.Show("首先添加视频流.",
                         "" _

@@ -3,10 +3,6 @@ Imports Microsoft.Win32
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-#Region "Context Menus"
-#End Region
-#Region "vars"
-#End Region
 #Region "Processes Submenu Selecting"
     ''' <summary>
     ''' Clicked is matched against the Chinese menu captions, not the control names. A string that
@@ -221,7 +217,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' The same pattern as the other language handlers, stored under the code "no".
     ''' </summary>
-    Private Sub numLangNOR_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles numLangNOR.Click
+    Private Sub mnuLangNOR_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLangNOR.Click
         For Each item As ListViewItem In Me.lstvMux.SelectedItems
             Me.lstLang.Items(item.Index) = "no"
         Next
