@@ -24,8 +24,8 @@ Public Class BGAbout
         ' Name and version come from the running assembly file's version resource, so the caption
         ' follows whatever version attributes the build stamps.
         Dim oFileVersionInfo As FileVersionInfo = System.Diagnostics.FileVersionInfo.GetVersionInfo(System.Reflection.Assembly.GetExecutingAssembly.Location)
-        Me.ProductName = oFileVersionInfo.ProductName.ToString()
-        Me.Version = oFileVersionInfo.FileVersion.ToString()
+        Me.ProductName = oFileVersionInfo.ProductName
+        Me.Version = oFileVersionInfo.FileVersion
         oFileVersionInfo = Nothing
     End Sub
     ' ========================================================================================================================

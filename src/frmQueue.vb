@@ -9,10 +9,7 @@ Public Class frmQueue
 
     Private Sub frmQueue_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Dim ptQueue As New Point
-
-        ptQueue = Nothing
-        ptQueue = Me.Location
+        Dim ptQueue As Point = Me.Location
 
         ' (0, 0) is taken as never placed, and then the window is put just below the main form.
         If ptQueue.X = 0 And ptQueue.Y = 0 Then

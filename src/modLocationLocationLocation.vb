@@ -495,11 +495,11 @@ Module modLocationLocationLocation
 
         Select Case iState
             Case 0
-                sState = CType(FormWindowState.Normal, FormWindowState).ToString
+                sState = FormWindowState.Normal.ToString
             Case 1
-                sState = CType(FormWindowState.Minimized, FormWindowState).ToString
+                sState = FormWindowState.Minimized.ToString
             Case 2
-                sState = CType(FormWindowState.Maximized, FormWindowState).ToString
+                sState = FormWindowState.Maximized.ToString
         End Select
         ' Any value other than 0 to 2 gives an empty string.
         ConvertStateToString = sState
@@ -510,11 +510,11 @@ Module modLocationLocationLocation
     ''' </summary>
     Private Function ConvertStateToInteger(ByVal sState As String) As Integer
         Select Case sState
-            Case CType(FormWindowState.Normal, FormWindowState).ToString
+            Case FormWindowState.Normal.ToString
                 ConvertStateToInteger = 0
-            Case CType(FormWindowState.Minimized, FormWindowState).ToString
+            Case FormWindowState.Minimized.ToString
                 ConvertStateToInteger = 1
-            Case CType(FormWindowState.Maximized, FormWindowState).ToString
+            Case FormWindowState.Maximized.ToString
                 ConvertStateToInteger = 2
         End Select
 
