@@ -15,13 +15,9 @@ Partial Public Class frmMain
     Private Sub txtExtract_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles txtExtract.DragDrop
 
         ' 处理其他文本输入文件 发送者 Mpeg4 选项卡页中的文本输入控件
-        Dim astrMessage() As String = e.Data.GetData(DataFormats.FileDrop)
-        Dim iStartingLine As Integer
+        Dim astrFiles() As String = e.Data.GetData(DataFormats.FileDrop)
         Dim iItemsCount As Integer
-        Dim mFile1 As String
-        iStartingLine = 0
         iItemsCount = lstvExtract.Items.Count
-        mFile1 = String.Empty
         If iItemsCount > 0 Then
             lstvExtract.Items.Clear()
             lstExtractFile.Items.Clear()
@@ -38,22 +34,22 @@ Partial Public Class frmMain
         btnExtract.Enabled = False
 
         ' 获取文件
-        Dim w, x, y, z, i, iVideo, iAudio, iText As Integer
-        Dim s, file, ext As String
+        Dim w, iAudioCount, iVideoCount, iTextCount, iVideo, iAudio, iText As Integer
+        Dim sName, sPath, ext As String
         Dim trackCount() As Integer = Nothing
-        For w = 0 To Astrmessage.Count - 1
+        For w = 0 To astrFiles.Count - 1
             Application.DoEvents()
             trackCount = Nothing
-            file = Astrmessage(w)
-            s = IO.Path.GetFileName(file)
-            ext = IO.Path.GetExtension(s)
+            sPath = astrFiles(w)
+            sName = IO.Path.GetFileName(sPath)
+            ext = IO.Path.GetExtension(sName)
             ' ".avi" becomes "AVI". A file without an extension gives an empty string and takes
             ' the -raw branches.
             ext = UCase(Replace$(ext, ".", ""))
             ' A missing file stops the whole drop. Files handled before it stay listed, and the
             ' title, status and buttons are restored here because the normal reset at the end is
             ' skipped.
-            If Not IO.File.Exists(file) Then
+            If Not IO.File.Exists(sPath) Then
                 MessageBox.Show("文件不存在.", Application.ProductName & " " & Application.ProductVersion, MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
                 Me.Text = Application.ProductName & " " & Application.ProductVersion
                 sStatusLabel.Text = "就绪..."
@@ -61,23 +57,21 @@ Partial Public Class frmMain
                 btnExtract.Enabled = True
                 Exit Sub
             End If
-            txtExtract.Text = file
+            txtExtract.Text = sPath
 
             Dim BasicInfoMP4 As New MediaInfo
-            BasicInfoMP4.Open(file)
+            BasicInfoMP4.Open(sPath)
             'get audio track count
-            x = BasicInfoMP4.Count_Get(StreamKind.Audio, UInteger.MaxValue)
+            iAudioCount = BasicInfoMP4.Count_Get(StreamKind.Audio, UInteger.MaxValue)
             'get video track count
-            y = BasicInfoMP4.Count_Get(StreamKind.Visual, UInteger.MaxValue)
+            iVideoCount = BasicInfoMP4.Count_Get(StreamKind.Visual, UInteger.MaxValue)
             'get text track count
-            z = BasicInfoMP4.Count_Get(StreamKind.Text, UInteger.MaxValue)
-            'get overall track count
-            i = x + y + z
+            iTextCount = BasicInfoMP4.Count_Get(StreamKind.Text, UInteger.MaxValue)
             'add video track to list
-            If y > 0 Then
-                For iVideo = 0 To y - 1
+            If iVideoCount > 0 Then
+                For iVideo = 0 To iVideoCount - 1
                     'set some track info
-                    modShellAndWait.mtVideoFile.FileName = s
+                    modShellAndWait.mtVideoFile.FileName = sName
                     ' mtVideoFile is one shared record that is overwritten for every track, so
                     ' after the loop it holds only the last video track read.
                     modShellAndWait.mtVideoFile.Format = BasicInfoMP4.Get_(StreamKind.Visual, iVideo, "Format", InfoKind.Text, InfoKind.Name)
@@ -98,23 +92,23 @@ Partial Public Class frmMain
                     ' With several streams, the first stream's row and command are added, then the
                     ' message is shown and the loop ends, so an AVI lists at most one video row.
                     If ext = "AVI" Then
-                        lstExtractCL.Items.Add(" -aviraw video """ & Astrmessage(w) & """")
-                        If y > 1 Then
+                        lstExtractCL.Items.Add(" -aviraw video """ & astrFiles(w) & """")
+                        If iVideoCount > 1 Then
                             MessageBox.Show("由于 mp4box 的限制, 仅第一个视频流将从 AVI 容器中提取.", Application.ProductName & " " & Application.ProductVersion, MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
                             Exit For
                         End If
                     Else
                         ' The track number passed to -raw is the MediaInfo "ID" field, not the
                         ' loop index.
-                        lstExtractCL.Items.Add(" -raw " & modShellAndWait.mtVideoFile.TrackID & " """ & Astrmessage(w) & """")
+                        lstExtractCL.Items.Add(" -raw " & modShellAndWait.mtVideoFile.TrackID & " """ & astrFiles(w) & """")
                     End If
                 Next iVideo
             End If
             'add audio track to list
-            If x > 0 Then
-                For iAudio = 0 To x - 1
+            If iAudioCount > 0 Then
+                For iAudio = 0 To iAudioCount - 1
                     'set some track info
-                    modShellAndWait.mtAudioFile.FileName = s
+                    modShellAndWait.mtAudioFile.FileName = sName
                     modShellAndWait.mtAudioFile.Format = BasicInfoMP4.Get_(StreamKind.Audio, iAudio, "Format", InfoKind.Text, InfoKind.Name)
                     'set proper value for mp3 content
                     If modShellAndWait.mtAudioFile.Format = "MPEG Audio" Then modShellAndWait.mtAudioFile.Format = "MP3"
@@ -133,20 +127,20 @@ Partial Public Class frmMain
                     lstvExtract.Items.Add(objaListItem)
                     ' Same AVI rule for audio: at most one audio row and command per AVI file.
                     If ext = "AVI" Then
-                        lstExtractCL.Items.Add(" -aviraw audio """ & Astrmessage(w) & """")
-                        If x > 1 Then
+                        lstExtractCL.Items.Add(" -aviraw audio """ & astrFiles(w) & """")
+                        If iAudioCount > 1 Then
                             MessageBox.Show("由于 mp4box 的限制, 仅第一个音频流将从 AVI 容器中提取.", Application.ProductName & " " & Application.ProductVersion, MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
                             Exit For
                         End If
                     Else
-                        lstExtractCL.Items.Add(" -raw " & modShellAndWait.mtAudioFile.TrackID & " """ & Astrmessage(w) & """")
+                        lstExtractCL.Items.Add(" -raw " & modShellAndWait.mtAudioFile.TrackID & " """ & astrFiles(w) & """")
                     End If
                 Next iAudio
             End If
             'add text track to list
-            For iText = 0 To z - 1
+            For iText = 0 To iTextCount - 1
                 'set some track info
-                modShellAndWait.mtTextFile.FileName = s
+                modShellAndWait.mtTextFile.FileName = sName
                 modShellAndWait.mtTextFile.Format = BasicInfoMP4.Get_(StreamKind.Text, iText, "Format", InfoKind.Text, InfoKind.Name)
                 modShellAndWait.mtTextFile.TrackID = BasicInfoMP4.Get_(StreamKind.Text, iText, "ID", InfoKind.Text, InfoKind.Name)
                 'add text track to list
@@ -159,14 +153,14 @@ Partial Public Class frmMain
                 ' Timed text tracks are extracted with -srt and every other text format with -raw.
                 ' UCase makes the comparison ignore case.
                 If UCase(modShellAndWait.mtTextFile.Format) = "TIMED TEXT" Then
-                    lstExtractCL.Items.Add(" -srt " & modShellAndWait.mtTextFile.TrackID & " """ & Astrmessage(w) & """")
+                    lstExtractCL.Items.Add(" -srt " & modShellAndWait.mtTextFile.TrackID & " """ & astrFiles(w) & """")
                 Else
-                    lstExtractCL.Items.Add(" -raw " & modShellAndWait.mtTextFile.TrackID & " """ & Astrmessage(w) & """")
+                    lstExtractCL.Items.Add(" -raw " & modShellAndWait.mtTextFile.TrackID & " """ & astrFiles(w) & """")
                 End If
             Next iText
             ' A new MediaInfo object is opened and closed for each file.
             BasicInfoMP4.Close()
-            lstExtractFile.Items.Add(Astrmessage(w))
+            lstExtractFile.Items.Add(astrFiles(w))
         Next w
 
 
@@ -194,21 +188,21 @@ Partial Public Class frmMain
     Private Sub txtSplitOpen_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles txtSplitOpen.DragDrop
 
         ' 处理其他文本输入文件 发送者 Mpeg4 选项卡页中的文本输入控件
-        Dim AstrMessage() As String
-        Dim file, s, ext As String
-        AstrMessage = e.Data.GetData(DataFormats.FileDrop)
-        file = AstrMessage(0)
-        s = IO.Path.GetFileName(file)
-        ext = IO.Path.GetExtension(s)
+        Dim astrFiles() As String
+        Dim sPath, sName, ext As String
+        astrFiles = e.Data.GetData(DataFormats.FileDrop)
+        sPath = astrFiles(0)
+        sName = IO.Path.GetFileName(sPath)
+        ext = IO.Path.GetExtension(sName)
         ext = UCase(Replace$(ext, ".", ""))
-        If Not IO.File.Exists(file) Then
+        If Not IO.File.Exists(sPath) Then
             MessageBox.Show("文件不存在.", Application.ProductName & " " & Application.ProductVersion, MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
             Exit Sub
         End If
 
         ' 获取 mpeg4 基本信息
         Dim BasicInfoMP4 As New MediaInfo
-        BasicInfoMP4.Open(file)
+        BasicInfoMP4.Open(sPath)
         Dim i As Integer = 0
         i = i + BasicInfoMP4.Count_Get(StreamKind.Visual, UInteger.MaxValue) 'get video track count
         ' The warning does not block the file. It is still selected below.
@@ -217,7 +211,7 @@ Partial Public Class frmMain
             MessageBox.Show("分割具有多个视频轨道的文件可能会导致错误.", Application.ProductName & " " & Application.ProductVersion, MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
         End If
         BasicInfoMP4.Close()
-        txtSplitOpen.Text = file
+        txtSplitOpen.Text = sPath
     End Sub
 
     Private Sub txtSplitOpen_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles txtSplitOpen.DragEnter

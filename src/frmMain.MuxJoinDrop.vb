@@ -15,18 +15,18 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub lstvMux_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lstvMux.DragDrop
         'A collection of "files" to import (come in the form of strings).
-        Dim TotalFiles() As String = e.Data.GetData(DataFormats.FileDrop)
+        Dim DroppedFiles() As String = e.Data.GetData(DataFormats.FileDrop)
 
         'Reset what kind of file we have
         Dim myFileExt As String = "*.idx;*.srt;*.ttxt;*.264;*.aac;*.h264;*.cmp;*.ac3;*.mp3;*.m4a;*.m4v;*.m1v;*.m2v;*.263;*.h263;*.26l;*.h26l;*.avi;*.mp4;*.m2t;*.ts;*.mpg;*.mpeg;*.vob;*.f4v;*.flv|所有文件 (*.*)|*.*"
 
         'This loops through all the files and adds those that are streamable to the mux list.
-        For i As Integer = 0 To TotalFiles.Count - 1
+        For i As Integer = 0 To DroppedFiles.Count - 1
             'First check how many items are currently on our list
             Dim NumberOfItemsInList As Integer = Me.lstFile.Items.Count
 
             'Get our file path
-            Dim FilePath As String = TotalFiles(i)
+            Dim FilePath As String = DroppedFiles(i)
 
             'Get just the filename and extension
             Dim FileName As String = IO.Path.GetFileName(FilePath)
@@ -36,27 +36,27 @@ Partial Public Class frmMain
             FileExt = Replace(FileExt, ".", "")
 
             'Instantiate MediaInfo
-            Dim FileInfo As New MediaInfo
+            Dim FileMediaInfo As New MediaInfo
 
             'Open the file
-            FileInfo.Open(FilePath)
+            FileMediaInfo.Open(FilePath)
 
             'Get number of audio/video and text streams
-            Dim num_audio As Integer = FileInfo.Count_Get(StreamKind.Audio, UInteger.MaxValue)
-            Dim num_video As Integer = FileInfo.Count_Get(StreamKind.Visual, UInteger.MaxValue)
-            Dim num_text As Integer = FileInfo.Count_Get(StreamKind.Text, UInteger.MaxValue)
+            Dim num_audio As Integer = FileMediaInfo.Count_Get(StreamKind.Audio, UInteger.MaxValue)
+            Dim num_video As Integer = FileMediaInfo.Count_Get(StreamKind.Visual, UInteger.MaxValue)
+            Dim num_text As Integer = FileMediaInfo.Count_Get(StreamKind.Text, UInteger.MaxValue)
 
             'Messages to display if streams don't agree with this version, or if busy.
             If num_video > 0 And NumberOfItemsInList > 0 Then
                 MessageBox.Show("混合时仅支持一个视频流." & vbCrLf & vbCrLf & "通过合并标签支持合并连接.", Application.ProductName & " " & Application.ProductVersion, MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
-                FileInfo.Close()
+                FileMediaInfo.Close()
                 Exit Sub
 
                 'Process a audio/video file
             ElseIf num_video > 0 Then
                 'Populate mtFile structure
                 mtVideoFile.FileName = FileName
-                mtVideoFile.Format = FileInfo.Get_(StreamKind.Visual, 0, "Format", InfoKind.Text, InfoKind.Name)
+                mtVideoFile.Format = FileMediaInfo.Get_(StreamKind.Visual, 0, "Format", InfoKind.Text, InfoKind.Name)
 
                 ' The join checks compare these Format strings between files, so this rename must
                 ' stay the same as the one in lstvJoin_DragDrop.
@@ -64,35 +64,35 @@ Partial Public Class frmMain
                     mtVideoFile.Format = "XViD"
                 End If
 
-                mtVideoFile.FormatInfo = FileInfo.Get_(StreamKind.Visual, 0, "Format/Info", InfoKind.Text, InfoKind.Name)
+                mtVideoFile.FormatInfo = FileMediaInfo.Get_(StreamKind.Visual, 0, "Format/Info", InfoKind.Text, InfoKind.Name)
                 ' Empty MediaInfo values are replaced with "Unknown" so the row text has no empty
                 ' fields between the separators.
                 If mtVideoFile.FormatInfo = String.Empty Then
                     mtVideoFile.FormatInfo = "Unknown"
                 End If
 
-                mtVideoFile.FormatProfile = FileInfo.Get_(StreamKind.Visual, 0, "Codec_Profile", InfoKind.Text, InfoKind.Name)
+                mtVideoFile.FormatProfile = FileMediaInfo.Get_(StreamKind.Visual, 0, "Codec_Profile", InfoKind.Text, InfoKind.Name)
                 If mtVideoFile.FormatProfile = String.Empty Then
                     mtVideoFile.FormatProfile = "Unknown"
                 End If
 
-                mtVideoFile.Duration = FileInfo.Get_(StreamKind.Visual, 0, "Duration/String", InfoKind.Text, InfoKind.Name)
+                mtVideoFile.Duration = FileMediaInfo.Get_(StreamKind.Visual, 0, "Duration/String", InfoKind.Text, InfoKind.Name)
                 If mtVideoFile.Duration = String.Empty Then
                     mtVideoFile.Duration = "Unknown"
                 End If
 
-                mtVideoFile.FrameRate = FileInfo.Get_(StreamKind.Visual, 0, "FrameRate", InfoKind.Text, InfoKind.Name)
+                mtVideoFile.FrameRate = FileMediaInfo.Get_(StreamKind.Visual, 0, "FrameRate", InfoKind.Text, InfoKind.Name)
                 If mtVideoFile.FrameRate = String.Empty Then
                     mtVideoFile.FrameRate = "Unknown"
                 End If
 
-                mtVideoFile.BitRate = FileInfo.Get_(StreamKind.Visual, 0, "BitRate/String", InfoKind.Text, InfoKind.Name)
+                mtVideoFile.BitRate = FileMediaInfo.Get_(StreamKind.Visual, 0, "BitRate/String", InfoKind.Text, InfoKind.Name)
                 If mtVideoFile.BitRate = String.Empty Then
                     mtVideoFile.BitRate = "Unknown"
                 End If
 
-                mtVideoFile.Width = FileInfo.Get_(StreamKind.Visual, 0, "Width", InfoKind.Text, InfoKind.Name)
-                mtVideoFile.Height = FileInfo.Get_(StreamKind.Visual, 0, "Height", InfoKind.Text, InfoKind.Name)
+                mtVideoFile.Width = FileMediaInfo.Get_(StreamKind.Visual, 0, "Width", InfoKind.Text, InfoKind.Name)
+                mtVideoFile.Height = FileMediaInfo.Get_(StreamKind.Visual, 0, "Height", InfoKind.Text, InfoKind.Name)
                 ' For a 1920 by 1080 stream this gives "1920 x 1080 pixels"; the join resolution
                 ' check compares this whole string, so its wording must match in both handlers.
                 mtVideoFile.Resolution = mtVideoFile.Width & " x " & mtVideoFile.Height & " pixels"
@@ -105,7 +105,7 @@ Partial Public Class frmMain
                 Me.lstvMux.Items.Add(videoIt)
                 ' The full dropped path is stored here, while the list view shows only the file
                 ' name.
-                Me.lstFile.Items.Add(TotalFiles(i))
+                Me.lstFile.Items.Add(DroppedFiles(i))
                 'Frame Rate
                 If mtVideoFile.FrameRate = "Unknown" Then
                     Me.lstFPS.Items.Add("NULL")
@@ -115,11 +115,11 @@ Partial Public Class frmMain
                 'Delay
                 Me.lstDelay.Items.Add("0")
                 'Title
-                If FileInfo.Get_(StreamKind.Visual, 0, "Title", InfoKind.Text, InfoKind.Name) = "" Then
+                If FileMediaInfo.Get_(StreamKind.Visual, 0, "Title", InfoKind.Text, InfoKind.Name) = "" Then
                     ' The title falls back to the file name when the field is empty.
                     Me.lstTitle.Items.Add(FileName)
                 Else
-                    Me.lstTitle.Items.Add(FileInfo.Get_(StreamKind.Visual, 0, "Title", InfoKind.Text, InfoKind.Name))
+                    Me.lstTitle.Items.Add(FileMediaInfo.Get_(StreamKind.Visual, 0, "Title", InfoKind.Text, InfoKind.Name))
                 End If
                 'Language
                 Me.lstLang.Items.Add("Unknown")
@@ -128,45 +128,45 @@ Partial Public Class frmMain
                 'First check to see if there aren't any video streams already in the mux list
                 If NumberOfItemsInList = 0 Then
                     MessageBox.Show("首先添加视频流.", Application.ProductName & " " & Application.ProductVersion, MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
-                    FileInfo.Close()
+                    FileMediaInfo.Close()
                     Exit Sub
                 End If
 
                 'Populate mtFile structure
                 mtAudioFile.FileName = FileName
-                mtAudioFile.Format = FileInfo.Get_(StreamKind.Audio, 0, "Format", InfoKind.Text, InfoKind.Name)
+                mtAudioFile.Format = FileMediaInfo.Get_(StreamKind.Audio, 0, "Format", InfoKind.Text, InfoKind.Name)
 
                 'Changes format so it contains MP3
                 If mtAudioFile.Format = "MPEG Audio" Then
                     mtAudioFile.Format = "MP3"
                 End If
 
-                mtAudioFile.Duration = FileInfo.Get_(StreamKind.Audio, 0, "Duration/String", InfoKind.Text, InfoKind.Name)
+                mtAudioFile.Duration = FileMediaInfo.Get_(StreamKind.Audio, 0, "Duration/String", InfoKind.Text, InfoKind.Name)
                 If mtAudioFile.Duration = String.Empty Then
                     mtAudioFile.Duration = "Unkown"
                 End If
 
-                mtAudioFile.BitRate = FileInfo.Get_(StreamKind.Audio, 0, "BitRate/String", InfoKind.Text, InfoKind.Name)
+                mtAudioFile.BitRate = FileMediaInfo.Get_(StreamKind.Audio, 0, "BitRate/String", InfoKind.Text, InfoKind.Name)
                 If mtAudioFile.BitRate = String.Empty Then
                     mtAudioFile.BitRate = "Uknown"
                 End If
 
-                mtAudioFile.Channels = FileInfo.Get_(StreamKind.Audio, 0, "Channel(s)/String", InfoKind.Text, InfoKind.Name)
+                mtAudioFile.Channels = FileMediaInfo.Get_(StreamKind.Audio, 0, "Channel(s)/String", InfoKind.Text, InfoKind.Name)
                 If mtAudioFile.Channels = String.Empty Then
                     mtAudioFile.Channels = "Uknown"
                 End If
 
-                mtAudioFile.SamplingRate = FileInfo.Get_(StreamKind.Audio, 0, "SamplingRate/String", InfoKind.Text, InfoKind.Name)
+                mtAudioFile.SamplingRate = FileMediaInfo.Get_(StreamKind.Audio, 0, "SamplingRate/String", InfoKind.Text, InfoKind.Name)
                 If mtAudioFile.SamplingRate = String.Empty Then
                     mtAudioFile.SamplingRate = "Uknown"
                 End If
 
                 'Grab ISO/IEC 639-2 B code (eng, che)
-                mtAudioFile.Language = FileInfo.Get_(StreamKind.Audio, 0, "Language/String2", InfoKind.Text, InfoKind.Name)
+                mtAudioFile.Language = FileMediaInfo.Get_(StreamKind.Audio, 0, "Language/String2", InfoKind.Text, InfoKind.Name)
 
                 'If no ISO/IEC 639-2  B code then atleast get the 3 letter ISO/IEC 639-2 T code (msa, zho)
                 If mtAudioFile.Language = String.Empty Then
-                    mtAudioFile.Language = FileInfo.Get_(StreamKind.Audio, 0, "Language/String3", InfoKind.Text, InfoKind.Name)
+                    mtAudioFile.Language = FileMediaInfo.Get_(StreamKind.Audio, 0, "Language/String3", InfoKind.Text, InfoKind.Name)
                 End If
 
                 'If we still don't have anything then just call it unknown.
@@ -180,16 +180,16 @@ Partial Public Class frmMain
 
                 'listviews
                 Me.lstvMux.Items.Add(audioIt)
-                Me.lstFile.Items.Add(TotalFiles(i))
+                Me.lstFile.Items.Add(DroppedFiles(i))
                 'Frame Rate
                 Me.lstFPS.Items.Add("NULL")
                 'Delay
                 Me.lstDelay.Items.Add("0")
                 'Title
-                If FileInfo.Get_(StreamKind.Audio, 0, "Title", InfoKind.Text, InfoKind.Name) = "" Then
+                If FileMediaInfo.Get_(StreamKind.Audio, 0, "Title", InfoKind.Text, InfoKind.Name) = "" Then
                     Me.lstTitle.Items.Add(FileName)
                 Else
-                    Me.lstTitle.Items.Add(FileInfo.Get_(StreamKind.Audio, 0, "Title", InfoKind.Text, InfoKind.Name))
+                    Me.lstTitle.Items.Add(FileMediaInfo.Get_(StreamKind.Audio, 0, "Title", InfoKind.Text, InfoKind.Name))
                 End If
                 'Language
                 Me.lstLang.Items.Add(mtAudioFile.Language)
@@ -198,20 +198,20 @@ Partial Public Class frmMain
                 'First check to see if there aren't any video streams already in the mux list
                 If NumberOfItemsInList < 1 Then
                     MessageBox.Show("首先添加视频流.", Application.ProductName & " " & Application.ProductVersion, MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
-                    FileInfo.Close()
+                    FileMediaInfo.Close()
                     Exit Sub
                 End If
 
                 'Populate mtFile structure
                 mtTextFile.FileName = FileName
-                mtTextFile.Format = FileInfo.Get_(StreamKind.Text, 0, "Format", InfoKind.Text, InfoKind.Name)
+                mtTextFile.Format = FileMediaInfo.Get_(StreamKind.Text, 0, "Format", InfoKind.Text, InfoKind.Name)
 
                 'Grab ISO/IEC 639-2 B code (eng, che)
-                mtTextFile.Language = FileInfo.Get_(StreamKind.Text, 0, "Language/String2", InfoKind.Text, InfoKind.Name)
+                mtTextFile.Language = FileMediaInfo.Get_(StreamKind.Text, 0, "Language/String2", InfoKind.Text, InfoKind.Name)
 
                 'If no ISO/IEC 639-2  B code then atleast get the 3 letter ISO/IEC 639-2 T code (msa, zho)
                 If mtTextFile.Language = String.Empty Then
-                    mtTextFile.Language = FileInfo.Get_(StreamKind.Text, 0, "Language/String3", InfoKind.Text, InfoKind.Name)
+                    mtTextFile.Language = FileMediaInfo.Get_(StreamKind.Text, 0, "Language/String3", InfoKind.Text, InfoKind.Name)
                 End If
 
                 'If we still don't have anything then just call it unknown.
@@ -222,7 +222,7 @@ Partial Public Class frmMain
                 'Check if we where given the wrong stream
                 If mtTextFile.Format = "RLE" Then
                     MessageBox.Show("加载 IDX 文件而不是子文件.", Application.ProductName & " " & Application.ProductVersion, MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
-                    FileInfo.Close()
+                    FileMediaInfo.Close()
                     Exit Sub
                 End If
 
@@ -259,7 +259,7 @@ Partial Public Class frmMain
                             FilePath = IO.Path.GetTempPath() & Replace(FileName, ".", "_") & ".idx"
 
                             'Now copy this idx to the temp directory so we can handle it properly (over an earlier copy).
-                            File.Copy(TotalFiles(i), FilePath, True)
+                            File.Copy(DroppedFiles(i), FilePath, True)
 
                             'Path of the associated .sub in the temp directory
                             Dim MySubFilePath As String = Replace(FilePath, ".idx", ".sub")
@@ -267,13 +267,13 @@ Partial Public Class frmMain
                             'Check if the .sub already exisits there (likely on 2nd run)
                             If Not File.Exists(MySubFilePath) Then
                                 'Now copy the .sub file to the same name as the idx filename
-                                File.Copy(Replace(TotalFiles(i), ".idx", ".sub", , , CompareMethod.Text), MySubFilePath)
+                                File.Copy(Replace(DroppedFiles(i), ".idx", ".sub", , , CompareMethod.Text), MySubFilePath)
                             End If
 
                         Catch ex As Exception
                             ' Without both copies there is nothing to mux, so no row is added.
                             MessageBox.Show("创建临时文件时出错." & vbCrLf & vbCrLf & "原始错误: " & ex.Message, Application.ProductName & " " & Application.ProductVersion, MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
-                            FileInfo.Close()
+                            FileMediaInfo.Close()
                             Exit Sub
                         End Try
                     End If
@@ -284,7 +284,7 @@ Partial Public Class frmMain
                     mtTextFile.StreamType = "Vobsub DVD 字幕"
                 Else
                     MessageBox.Show("无法识别流.", Application.ProductName & " " & Application.ProductVersion, MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
-                    FileInfo.Close()
+                    FileMediaInfo.Close()
                     Exit Sub
                 End If
 
@@ -302,10 +302,10 @@ Partial Public Class frmMain
                 'Delay
                 Me.lstDelay.Items.Add("0")
                 'Title
-                If FileInfo.Get_(StreamKind.Visual, 0, "Title", InfoKind.Text, InfoKind.Name) = "" Then
+                If FileMediaInfo.Get_(StreamKind.Visual, 0, "Title", InfoKind.Text, InfoKind.Name) = "" Then
                     Me.lstTitle.Items.Add(FileName)
                 Else
-                    Me.lstTitle.Items.Add(FileInfo.Get_(StreamKind.Visual, 0, "Title", InfoKind.Text, InfoKind.Name))
+                    Me.lstTitle.Items.Add(FileMediaInfo.Get_(StreamKind.Visual, 0, "Title", InfoKind.Text, InfoKind.Name))
                 End If
                 'Language
                 Me.lstLang.Items.Add(mtTextFile.Language)
@@ -313,14 +313,14 @@ Partial Public Class frmMain
             ElseIf UCase(FileExt) = "XML" Or UCase(FileExt) = "OGG" Or UCase(FileExt) = "OGM" Or UCase(FileExt) = "TXT" Or UCase(FileExt) = "TTXT" Then
                 'Populate mtFile structure
                 mtChapterFile.FileName = FileName
-                mtChapterFile.Format = FileInfo.Get_(StreamKind.Text, 0, "Format", InfoKind.Text, InfoKind.Name)
+                mtChapterFile.Format = FileMediaInfo.Get_(StreamKind.Text, 0, "Format", InfoKind.Text, InfoKind.Name)
 
                 'Grab ISO/IEC 639-2 B code (eng, che)
-                mtChapterFile.Language = FileInfo.Get_(StreamKind.Text, 0, "Language/String2", InfoKind.Text, InfoKind.Name)
+                mtChapterFile.Language = FileMediaInfo.Get_(StreamKind.Text, 0, "Language/String2", InfoKind.Text, InfoKind.Name)
 
                 'If no ISO/IEC 639-2  B code then atleast get the 3 letter ISO/IEC 639-2 T code (msa, zho)
                 If mtChapterFile.Language = String.Empty Then
-                    mtChapterFile.Language = FileInfo.Get_(StreamKind.Text, 0, "Language/String3", InfoKind.Text, InfoKind.Name)
+                    mtChapterFile.Language = FileMediaInfo.Get_(StreamKind.Text, 0, "Language/String3", InfoKind.Text, InfoKind.Name)
                 End If
 
                 'If we still don't have anything then just call it unknown.
@@ -345,10 +345,10 @@ Partial Public Class frmMain
                 'Delay
                 Me.lstDelay.Items.Add("0")
                 'Title
-                If FileInfo.Get_(StreamKind.Visual, 0, "Title", InfoKind.Text, InfoKind.Name) = "" Then
+                If FileMediaInfo.Get_(StreamKind.Visual, 0, "Title", InfoKind.Text, InfoKind.Name) = "" Then
                     Me.lstTitle.Items.Add(FileName)
                 Else
-                    Me.lstTitle.Items.Add(FileInfo.Get_(StreamKind.Visual, 0, "Title", InfoKind.Text, InfoKind.Name))
+                    Me.lstTitle.Items.Add(FileMediaInfo.Get_(StreamKind.Visual, 0, "Title", InfoKind.Text, InfoKind.Name))
                 End If
                 'Language
                 Me.lstLang.Items.Add(mtChapterFile.Language)
@@ -358,7 +358,7 @@ Partial Public Class frmMain
             End If
 
             'Close the mediafile
-            FileInfo.Close()
+            FileMediaInfo.Close()
         Next
     End Sub
 
@@ -380,7 +380,7 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub lstvJoin_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lstvJoin.DragDrop
         'A collection of "files" to import (come in the form of strings).
-        Dim TotalFiles() As String = e.Data.GetData(DataFormats.FileDrop)
+        Dim DroppedFiles() As String = e.Data.GetData(DataFormats.FileDrop)
 
         'Each reset
         Dim AddLine As String = String.Empty
@@ -391,7 +391,7 @@ Partial Public Class frmMain
         sStatusLabel.Text = "正在添加文件, 请稍候... "
 
         'This loops through all the files and adds those that are streamable to the join list.
-        For i As Integer = 0 To TotalFiles.Count - 1
+        For i As Integer = 0 To DroppedFiles.Count - 1
             'Base building mp4box str
             AddLine = """" & AppPath & "tools\MP4Box.exe" & """"
 
@@ -402,7 +402,7 @@ Partial Public Class frmMain
             Application.DoEvents()
 
             'Get our file path
-            Dim FilePath As String = TotalFiles(i)
+            Dim FilePath As String = DroppedFiles(i)
 
             'Get just the filename and extension
             Dim FileName As String = IO.Path.GetFileName(FilePath)
@@ -417,37 +417,37 @@ Partial Public Class frmMain
             End If
 
             'Instantiate MediaInfo
-            Dim FileInfo As New MediaInfo
+            Dim FileMediaInfo As New MediaInfo
 
             'Open the file
-            FileInfo.Open(FilePath)
+            FileMediaInfo.Open(FilePath)
 
             'Get number of audio/video streams
-            Dim num_audio As Integer = FileInfo.Count_Get(StreamKind.Audio, UInteger.MaxValue)
-            Dim num_video As Integer = FileInfo.Count_Get(StreamKind.Visual, UInteger.MaxValue)
+            Dim num_audio As Integer = FileMediaInfo.Count_Get(StreamKind.Audio, UInteger.MaxValue)
+            Dim num_video As Integer = FileMediaInfo.Count_Get(StreamKind.Visual, UInteger.MaxValue)
 
             'Message to display if unsupported file (text, audio/video)
             If num_audio <= 0 And num_video <= 0 Then
-                FileInfo.Close()
+                FileMediaInfo.Close()
                 MessageBox.Show("文件不包含音频或视频.", Application.ProductName & " " & Application.ProductVersion, MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
                 Exit Sub
             End If
 
             'Populate mtFile structure
             mtVideoFile.FileName = FileName
-            mtVideoFile.Format = FileInfo.Get_(StreamKind.Visual, 0, "Format", InfoKind.Text, InfoKind.Name)
+            mtVideoFile.Format = FileMediaInfo.Get_(StreamKind.Visual, 0, "Format", InfoKind.Text, InfoKind.Name)
 
             If mtVideoFile.Format = "MPEG-4 Visual" Then
                 mtVideoFile.Format = "XViD"
             End If
 
-            mtVideoFile.Duration = FileInfo.Get_(StreamKind.Visual, 0, "Duration/String", InfoKind.Text, InfoKind.Name)
+            mtVideoFile.Duration = FileMediaInfo.Get_(StreamKind.Visual, 0, "Duration/String", InfoKind.Text, InfoKind.Name)
             If mtVideoFile.Duration = String.Empty Then
                 mtVideoFile.Duration = "Unknown"
             End If
 
-            mtVideoFile.Width = FileInfo.Get_(StreamKind.Visual, 0, "Width", InfoKind.Text, InfoKind.Name)
-            mtVideoFile.Height = FileInfo.Get_(StreamKind.Visual, 0, "Height", InfoKind.Text, InfoKind.Name)
+            mtVideoFile.Width = FileMediaInfo.Get_(StreamKind.Visual, 0, "Width", InfoKind.Text, InfoKind.Name)
+            mtVideoFile.Height = FileMediaInfo.Get_(StreamKind.Visual, 0, "Height", InfoKind.Text, InfoKind.Name)
             mtVideoFile.Resolution = mtVideoFile.Width & " x " & mtVideoFile.Height & " pixels"
 
             'ListView items
@@ -480,13 +480,13 @@ Partial Public Class frmMain
             If FormatCheck = False Then
                 Dim ConfirmAnswer As DialogResult = MessageBox.Show("格式不匹配, 可能会发生错误." & vbCrLf & vbCrLf & "继续添加?", Application.ProductName & " " & Application.ProductVersion, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
                 If ConfirmAnswer <> Windows.Forms.DialogResult.Yes Then
-                    FileInfo.Close()
+                    FileMediaInfo.Close()
                     Exit Sub
                 End If
             ElseIf ResolutionCheck = False Then
                 Dim ConfirmAnswer As DialogResult = MessageBox.Show("分辨率不匹配, 可能会发生错误." & vbCrLf & vbCrLf & "继续添加?", Application.ProductName & " " & Application.ProductVersion, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
                 If ConfirmAnswer <> Windows.Forms.DialogResult.Yes Then
-                    FileInfo.Close()
+                    FileMediaInfo.Close()
                     Exit Sub
                 End If
             Else
@@ -507,7 +507,7 @@ Partial Public Class frmMain
                 'Now check if length isn't reached
                 If AddLine.Length >= 32600 Then
                     MessageBox.Show("已达到命令行的最大长度." & vbCrLf & vbCrLf & "合并当前列表并将完成的文件与剩余文件合并.", Application.ProductName & " " & Application.ProductVersion, MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
-                    FileInfo.Close()
+                    FileMediaInfo.Close()
                     Exit Sub
                 End If
             End If
@@ -525,7 +525,7 @@ Partial Public Class frmMain
             Me.lstJoinResolution.Items.Add(mtVideoFile.Resolution)
 
             'Close the mediafile
-            FileInfo.Close()
+            FileMediaInfo.Close()
         Next
 
         'Return wait to normal
