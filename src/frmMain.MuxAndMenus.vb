@@ -345,9 +345,7 @@ Partial Public Class frmMain
             ' Only the unchecked state is pushed into bolHideMP4Box here. When the menu is
             ' checked, the flag keeps whatever value it already has.
             If mnuHideMP4.Checked = False Then bolHideMP4Box = False
-            Dim queuepoint As Drawing.Point
-            queuepoint = New Drawing.Point
-            queuepoint = frmQueue.Location
+            Dim queuepoint As Drawing.Point = frmQueue.Location
             ' A saved position of (0, 0) is treated as never saved, and the queue window is placed
             ' just below the main window. For example, Top 100 and Height 400 put the queue at Top
             ' 500.
@@ -365,8 +363,8 @@ Partial Public Class frmMain
         ' AppPath always ends in a backslash, so the file names below are appended without a
         ' separator.
         AppPath = (Path.GetFullPath(Application.StartupPath) & "\")
-        msLogFile = AppPath & "mymp4box_gui.log"
-        msMP4boxLog = AppPath & "mp4box_log.log"
+        msLogFile = AppPath & mcsLogFile
+        msMP4boxLog = AppPath & mcsMP4boxLog
         MP4BoxAndPath = Chr(34) & AppPath & "tools\MP4Box.exe" & Chr(34)
         If mnuLogFile.Checked = True Then
             mtShellAndWait.bLogFile = True
