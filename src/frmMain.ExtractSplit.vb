@@ -375,7 +375,6 @@ Partial Public Class frmMain
             .RestoreDirectory = True
 
             If .ShowDialog() = Windows.Forms.DialogResult.OK Then
-                Dim i As Integer
                 Dim j As Integer
                 Dim MI As MediaInfo
                 Dim FullFileName As String

@@ -351,7 +351,6 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub btnJoinSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnJoinSave.Click
-        Dim myStream As Stream = Nothing
         SaveDLG.Title = "输出到..."
         SaveDLG.FileName = String.Empty
         SaveDLG.Filter = "MP4 (*.mp4)|*.mp4|3GP (*.3gp)|*.3gp|3G2 (*.3g2)|*.3g2"

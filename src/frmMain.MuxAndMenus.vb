@@ -28,7 +28,6 @@ Partial Public Class frmMain
     Private Sub btnOutput_Click(ByVal sender As System.Object, _
                                 ByVal e As System.EventArgs) _
                                 Handles btnOutput.Click
-        Dim myStream As Stream = Nothing
         SaveDLG.Title = "输出到..."
         SaveDLG.FileName = String.Empty
         SaveDLG.Filter = "MP4 (*.mp4)|*.mp4|3GP (*.3gp)|*.3gp|3G2 (*.3g2)|*.3g2"
