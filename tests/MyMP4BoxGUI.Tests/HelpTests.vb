@@ -89,9 +89,9 @@ Public Class HelpTests
     <Fact>
     Public Sub BugReportArrivesAtTheMailServerAndABadAddressShowsTheError()
         Dim before As Integer = Directory.GetFiles(csMailDir).Length
-        ' The setting is application-scoped, read from the entry program's config, here the runner's.
-        My_MP4Box_GUI.My.MySettings.Default("SmtpServer") = "127.0.0.1"
         Ui.Run(Sub()
+                   ' The setting is application-scoped, read from the entry program's config, here the runner's.
+                   My_MP4Box_GUI.My.MySettings.Default("SmtpServer") = "127.0.0.1"
                    Dim seen As List(Of String) = Ui.Answering({Fill("reporter@example.com", "Crash when muxing"), DialogResult.OK}, Sub() Ui.Main.mnuSendBugReport.PerformClick())
                    Assert.StartsWith("感谢您的错误报告.", seen.Single())
                    Dim sError As String = Assert.ThrowsAny(Of FormatException)(Function() New MailAddress("not an address")).Message

@@ -1,5 +1,13 @@
 Public Class SettingsTests
-    Private Shared ReadOnly Settings As My_MP4Box_GUI.My.MySettings = My_MP4Box_GUI.My.MySettings.Default
+    ''' <summary>
+    ''' Read on the UI thread only: the first read of Default ties the save at exit to the calling
+    ''' thread's My.Application.
+    ''' </summary>
+    Private Shared ReadOnly Property Settings As My_MP4Box_GUI.My.MySettings
+        Get
+            Return My_MP4Box_GUI.My.MySettings.Default
+        End Get
+    End Property
 
     ''' <summary>Answers frmAdvanced: the change is made, then OK or Cancel pressed once the tick is over.</summary>
     Private Shared Function Advanced(ByVal change As Action(Of frmAdvanced), ByVal bOk As Boolean) As Action(Of Form)

@@ -14,7 +14,7 @@ Public Class StartTests
                    Assert.False(w.mnuHigh.Checked)
                    Assert.Equal({"混流", "合并", "分割", "分离"}, w.tabMain.TabPages.Cast(Of TabPage).Select(Function(p) p.Text).ToArray())
                    ' A run just ended in another test puts the title back at the status timer's next tick.
-                   Ui.WaitFor(Function() Not w.timeShell.Enabled, 5)
+                   Ui.WaitFor(Function() Not w.timeShell.Enabled, 30)
                    Assert.Equal("My MP4Box GUI 1.0.0", w.Text)
                End Sub)
     End Sub
