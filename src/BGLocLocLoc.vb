@@ -537,10 +537,10 @@ Public Class BGLocLocLoc
     ''' False as soon as either one differs.
     ''' </summary>
     Private Function SizeIsSame(ByVal lWidth As Long, ByVal lHeight As Long) As Boolean
-        Dim lTop, lLeft As Long
-        lLeft = mfrm.Width
-        lTop = mfrm.Height
-        If lLeft = lWidth And lTop = lHeight Then
+        Dim lFormHeight, lFormWidth As Long
+        lFormWidth = mfrm.Width
+        lFormHeight = mfrm.Height
+        If lFormWidth = lWidth And lFormHeight = lHeight Then
             SizeIsSame = True
         End If
     End Function
