@@ -36,10 +36,8 @@ Partial Public Class frmMain
         ' 获取文件
         Dim w, iAudioCount, iVideoCount, iTextCount, iVideo, iAudio, iText As Integer
         Dim sName, sPath, ext As String
-        Dim trackCount() As Integer = Nothing
         For w = 0 To astrFiles.Count - 1
             Application.DoEvents()
-            trackCount = Nothing
             sPath = astrFiles(w)
             sName = IO.Path.GetFileName(sPath)
             ext = IO.Path.GetExtension(sName)
