@@ -256,14 +256,10 @@ Public Class cFilenameParse
             ' Tested before the root check, so a file sitting directly in the root is still found.
             If System.IO.File.Exists(sFolder & sFileName) Then
                 Return sFolder & sFileName
-            ElseIf System.IO.Path.IsPathRooted(sFolder) _
-                AndAlso oFile.RemoveBackslash(sFolder).ToUpper = oFile.RemoveBackslash(sVolumn).ToUpper Then
-                bNotFound = True
-                ' On failure the original path comes back unchanged, so callers must test
-                ' bNotFound, not the return value.
-                Return sFileNameWithPath
             End If
         End While
+        ' On failure the original path comes back unchanged, so callers must test bNotFound, not
+        ' the return value.
         bNotFound = True
         Return sFileNameWithPath
     End Function
